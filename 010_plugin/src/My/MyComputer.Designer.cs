@@ -1,0 +1,12 @@
+namespace plugin.My {
+    
+    
+    [global::System.CodeDom.Compiler.GeneratedCodeAttribute("MyTemplate", "10.0.0.0")]
+    [global::System.ComponentModel.EditorBrowsableAttribute((System.ComponentModel.EditorBrowsableState.Never))]
+    internal class MyComputer : global::Microsoft.VisualBasic.Devices.Computer {
+        [global::System.Diagnostics.DebuggerHiddenAttribute()]
+        [global::System.ComponentModel.EditorBrowsableAttribute((System.ComponentModel.EditorBrowsableState.Never))]
+        public MyComputer() {
+        }
+    }
+}
