@@ -10,17 +10,17 @@ Imports System.Runtime.InteropServices
 Public Class DbrIni
 #Region "Windows API"
     Private Declare Function WritePrivateProfileString Lib "KERNEL32.DLL" _
-        (ByVal lpAppName As String, _
-         ByVal lpKeyName As String, _
-         ByVal lpString As String, _
-         ByVal lpFileName As String) As Integer
+        (<MarshalAs(UnmanagedType.LPStr)> ByVal lpAppName As String, _
+         <MarshalAs(UnmanagedType.LPStr)> ByVal lpKeyName As String, _
+         <MarshalAs(UnmanagedType.LPStr)> ByVal lpString As String, _
+         <MarshalAs(UnmanagedType.LPStr)> ByVal lpFileName As String) As Integer
     Private Declare Auto Function GetPrivateProfileString Lib "KERNEL32.DLL" _
-        (ByVal lpAppName As String, _
-         ByVal lpKeyName As String, _
-         ByVal lpDefault As String, _
+        (<MarshalAs(UnmanagedType.LPStr)> ByVal lpAppName As String, _
+         <MarshalAs(UnmanagedType.LPStr)> ByVal lpKeyName As String, _
+         <MarshalAs(UnmanagedType.LPStr)> ByVal lpDefault As String, _
          ByVal lpReturnedString As StringBuilder, _
          ByVal nSize As Integer, _
-         ByVal lpFileName As String) As Integer
+         <MarshalAs(UnmanagedType.LPStr)> ByVal lpFileName As String) As Integer
 #End Region
 
 #Region "構造体"

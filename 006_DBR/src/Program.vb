@@ -17,7 +17,7 @@ Module Program
     ''' <remarks></remarks>
     Friend Sub Main()
         ' This load only proves the plugin folder is reachable; Nothing aborts start-up.
-        Dim ip As IPlugin = LoadPlugin("security.dll", Nothing)
+        Dim ip As IPlugin = LoadPlugin("Security.dll", Nothing)
         Dim blnRtn As Boolean = False
         Dim strErr As String = ""
 

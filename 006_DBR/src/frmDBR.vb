@@ -488,7 +488,7 @@ Public Class frmDBR
         Me.Refresh()
 
         ' The progress window stays up until OdbcNotify hides it.
-        m_p.ShowMessage(ProgressWindow.LockType.Locktype_All)
+        m_p.ShowMessage(ProgressWindow.LockType.useSetRedraw)
 
         m_ObjectInfo = oi
 

@@ -127,8 +127,9 @@ Public Class Security
 
         period = -1
         notification = -1
-        Integer.TryParse(GetLogin("period"), period)
-        Integer.TryParse(GetLogin("notification"), notification)
+        ' A value that is not a number stays -1: TryParse would leave 0 (no expiry).
+        If Not Integer.TryParse(GetLogin("period"), period) Then period = -1
+        If Not Integer.TryParse(GetLogin("notification"), notification) Then notification = -1
         Try
             Dim pwst = GetLogin("passwordstart")
             passwordstart = New DateTime(pwst.Substring(0, 4), pwst.Substring(4, 2), pwst.Substring(6, 2))
@@ -192,6 +193,6 @@ Public Class Security
     End Function
 
     ' Notify
-    Public Event Notify(ByVal obj As Object) Implements plugin.IPlugin.Notify
+    Public Event Notify As plugin.IPlugin.NotifyEventHandler Implements plugin.IPlugin.Notify
 
 End Class

@@ -126,7 +126,7 @@ Public Class clsHome
 
     ' 通知(プラグインで発生したイベントを受け取ります)
     ' (IPluginHostを継承してイベントを発生するクラスで使用してください)
-    Public Event Notify(ByVal Pin As IPlugin, ByVal Type As Integer, ByVal Para As System.Collections.ArrayList) Implements IPlugin.Notify
+    Public Event Notify As IPlugin.NotifyEventHandler Implements IPlugin.Notify
 
     ' プラグインの実行
     Public Function Run(ByRef para As System.Collections.ArrayList) As Integer Implements IPlugin.Run

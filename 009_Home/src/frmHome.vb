@@ -841,7 +841,7 @@ Public Class frmHome
             End If
         Next
 
-        m_pw.ShowMessage(ProgressWindow.LockType.Modeless)
+        m_pw.ShowMessage(ProgressWindow.LockType.None)
 
         '開く
         AddHandler m_plugins("OdbcInfo").Notify, AddressOf OdbcNotify

@@ -1559,7 +1559,7 @@ Public Class clsOdbc
 
                         col_position = DBNull.Value
                         For kagan = 0 To dtKey.Rows.Count - 1
-                            If dtKey.Rows(kagan).Item("COLUMN_NAME").ToString = dt(row).Item("COLUMN_NAME").ToString Then
+                            If dtKey.Rows(kagan).Item("COLUMN_NAME").ToString = dt.Rows(row).Item("COLUMN_NAME").ToString Then
                                 col_position = dtKey.Rows(kagan).Item("KEY_SEQ")
                             End If
                         Next

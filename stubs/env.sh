@@ -1,0 +1,12 @@
+# Environment of the program under Mono on Linux, sourced by start.sh and tests/run.sh:
+# Windows paths in the code, the unixODBC driver list and the registry stand-in of stubs/.
+STUBS="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
+export MONO_IOMAP=all
+export ODBCSYSINI="$STUBS/odbc"
+export MONO_REGISTRY_PATH="$STUBS/registry"
+export DISPLAY="${DISPLAY:-:99}"
+# An X server for the windows: Xvfb on $DISPLAY unless one answers there already.
+if ! xdpyinfo -display "$DISPLAY" >/dev/null 2>&1; then
+    Xvfb "$DISPLAY" -screen 0 1280x1024x24 -nolisten tcp >/dev/null 2>&1 &
+    for _ in $(seq 50); do xdpyinfo -display "$DISPLAY" >/dev/null 2>&1 && break; sleep 0.2; done
+fi

@@ -1,0 +1,87 @@
+Imports System.Reflection
+
+''' <summary>
+''' Answers what the program shows while a test step runs on the test's thread: each message box is
+''' recorded and answered (OK, or the next of Answers), and each other form that appears goes once
+''' to OnForm. It works inside the program's own modal loops, where its timer ticks.
+''' </summary>
+Friend NotInheritable Class Dialogs
+    Implements IDisposable
+
+    Public ReadOnly Messages As New List(Of String)
+    Public ReadOnly Answers As New Queue(Of DialogResult)
+    Public OnForm As Action(Of Form)
+    Private ReadOnly m_Seen As New HashSet(Of Form)
+    Private ReadOnly m_Timer As New Timer With {.Interval = 50}
+
+    Public Sub New(Optional ByVal onForm As Action(Of Form) = Nothing)
+        Me.OnForm = onForm
+        For Each f As Form In Application.OpenForms
+            m_Seen.Add(f)
+        Next
+        AddHandler m_Timer.Tick, AddressOf Tick
+        m_Timer.Start()
+    End Sub
+
+    Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If Not f.Visible OrElse m_Seen.Contains(f) Then Continue For
+            m_Seen.Add(f)
+            Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+            If text IsNot Nothing Then
+                Messages.Add(CStr(text.GetValue(f)))
+                f.DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.OK)
+            ElseIf OnForm IsNot Nothing Then
+                OnForm(f)
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_Timer.Dispose()
+    End Sub
+End Class
+
+''' <summary>
+''' The sample configuration that ships with the program, copied fresh for a test and made the
+''' program's config folder; dbr.ini beside the runner is put back afterwards.
+''' </summary>
+Friend NotInheritable Class SampleConf
+    Implements IDisposable
+
+    Public Const Account As String = "admin"
+    Public Const Password As String = "dbradmin"
+    Public Const ConfigPassword As String = "dbrconfig"
+
+    Public ReadOnly Dir As String
+    Private ReadOnly m_Ini As String
+
+    Public Sub New()
+        Dir = Path.Combine(Path.GetTempPath(), "dbr-test-" & Guid.NewGuid().ToString("N")) & "/"
+        Dim source As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sampleconf")
+        For Each f As String In Directory.GetFiles(source, "*", SearchOption.AllDirectories)
+            Dim target As String = Dir & f.Substring(source.Length + 1)
+            Directory.CreateDirectory(Path.GetDirectoryName(target))
+            File.Copy(f, target)
+        Next
+        Directory.CreateDirectory(Dir & "script")
+        m_Ini = If(File.Exists(IniFile), File.ReadAllText(IniFile), Nothing)
+        dbr_Common.CommonModules.m_ConfigDir = Dir
+        dbr_Common.CommonModules.m_ConfigPass = ConfigPassword
+    End Sub
+
+    Public Shared ReadOnly Property IniFile As String
+        Get
+            Return dbr_Common.CommonModules.cIniFileName().Replace("\", "/")
+        End Get
+    End Property
+
+    Public Function UserFile(Optional ByVal account As String = Account, Optional ByVal password As String = Password) As XDocument
+        Return dbr_Common.CommonModules.DecodeUsrFile(dbr_Common.CommonModules.GetUserFileName(account), password)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If m_Ini Is Nothing Then File.Delete(IniFile) Else File.WriteAllText(IniFile, m_Ini)
+        Directory.Delete(Dir, True)
+    End Sub
+End Class
