@@ -669,7 +669,8 @@ Public Module CommonModules
                 firstLine = exText
             Else
                 pos = posCr
-                If pos > posLf Then
+                ' The first break of either kind; Mono's exception texts break with LF alone.
+                If pos < 0 OrElse (posLf >= 0 AndAlso pos > posLf) Then
                     pos = posLf
                 End If
                 firstLine = exText.Substring(0, pos)

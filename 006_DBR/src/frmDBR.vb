@@ -96,6 +96,11 @@ Public Class frmDBR
             ini.app.end_day = Date.Now.ToString("yyyy/MM/dd HH:mm:ss")
             ini.Save()
 
+            ' Mono's Application.Exit closes the MDI children after this window and fails on them:
+            ' they are closed first, as Windows does.
+            For Each child As Form In Me.MdiChildren
+                child.Close()
+            Next
             Application.Exit()
         End If
     End Sub
@@ -278,7 +283,9 @@ Public Class frmDBR
         Btn_Exit_Mng.Click, Btn_Exit_Tool.Click, _
         Btn_Exit_Read.Click
 
-        Application.Exit()
+        ' The question and the end run in Form1_FormClosing. Mono's Application.Exit closes the
+        ' hidden login window (the form of Application.Run) before it asks this one.
+        Me.Close()
     End Sub
 
     Private Sub ToolSt_Item_Arrange_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolSt_Item_Arrange.Click

@@ -17,6 +17,28 @@ Namespace C1.Win.C1Command
         Public Property VisualStyle As VisualStyle
         Public Property VisualStyleBase As VisualStyle
 
+        Private m_BackColor As Color = SystemColors.Control
+
+        ''' <summary>
+        ''' The colour behind the tabs, which the pages take on (a TabControl paints none of its own).
+        ''' </summary>
+        Public Overrides Property BackColor As Color
+            Get
+                Return m_BackColor
+            End Get
+            Set(value As Color)
+                m_BackColor = value
+                For Each page As TabPage In TabPages
+                    page.BackColor = value
+                Next
+            End Set
+        End Property
+
+        Protected Overrides Sub OnControlAdded(e As ControlEventArgs)
+            MyBase.OnControlAdded(e)
+            e.Control.BackColor = m_BackColor
+        End Sub
+
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
         End Sub
 

@@ -45,13 +45,7 @@ Public Class LoginTests
                 Assert.Equal("サンプル", home.TreeView1.Nodes(0).Nodes(0).Text)
                 Assert.False(String.IsNullOrEmpty(New DbrIni().app.start_day))
             Finally
-                ' Home's worker reads the row counts through OdbcInfo with this test's config.
-                Dim worker = CType(GetType(Home.frmHome).GetField("wt", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(main.MdiChildren(0)), ComponentModel.BackgroundWorker)
-                Dim until As Date = Date.Now.AddSeconds(30)
-                While worker IsNot Nothing AndAlso worker.IsBusy AndAlso Date.Now < until
-                    Application.DoEvents()
-                End While
-                main.Dispose()
+                Ui.Close(main)
             End Try
         End Using
     End Sub

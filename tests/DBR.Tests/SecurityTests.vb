@@ -21,9 +21,7 @@ Public Class SecurityTests
     <Fact>
     Public Sub UserFileWithoutPeriodIsRefused()
         Using conf As New SampleConf(), d As New Dialogs()
-            Dim usr As XDocument = conf.UserFile()
-            usr.Element("user").Element("login").Element("period").Remove()
-            CommonModules.EncodeUsrFile(usr, CommonModules.GetUserFileName(SampleConf.Account))
+            conf.EditUserFile(Sub(usr) usr.Element("user").Element("login").Element("period").Remove())
 
             Assert.Equal(0, New Security.Security().Run(Para(SampleConf.Password)))
             Assert.Contains("ユーザーファイルに不正なデータがあります", d.Messages.Single())

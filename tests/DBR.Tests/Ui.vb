@@ -66,8 +66,11 @@ Friend NotInheritable Class SampleConf
         Next
         Directory.CreateDirectory(Dir & "script")
         m_Ini = If(File.Exists(IniFile), File.ReadAllText(IniFile), Nothing)
+        File.WriteAllText(IniFile, "")
         dbr_Common.CommonModules.m_ConfigDir = Dir
         dbr_Common.CommonModules.m_ConfigPass = ConfigPassword
+        ' The plug-ins are loaded with the first main window of the process as their host.
+        dbr_Common.CommonModules.m_plugins = Nothing
     End Sub
 
     Public Shared ReadOnly Property IniFile As String
@@ -75,6 +78,15 @@ Friend NotInheritable Class SampleConf
             Return dbr_Common.CommonModules.cIniFileName().Replace("\", "/")
         End Get
     End Property
+
+    ''' <summary>
+    ''' Changes the sample user's file as the program keeps it.
+    ''' </summary>
+    Public Sub EditUserFile(ByVal edit As Action(Of XDocument))
+        Dim usr As XDocument = UserFile()
+        edit(usr)
+        dbr_Common.CommonModules.EncodeUsrFile(usr, dbr_Common.CommonModules.GetUserFileName(Account))
+    End Sub
 
     Public Function UserFile(Optional ByVal account As String = Account, Optional ByVal password As String = Password) As XDocument
         Return dbr_Common.CommonModules.DecodeUsrFile(dbr_Common.CommonModules.GetUserFileName(account), password)
@@ -85,3 +97,45 @@ Friend NotInheritable Class SampleConf
         Directory.Delete(Dir, True)
     End Sub
 End Class
+
+Friend Module Ui
+
+    ''' <summary>
+    ''' Logs in with the sample account through the login window and returns the main window.
+    ''' </summary>
+    Friend Function LogIn() As DBR.frmDBR
+        Using d As New Dialogs(), f As New DBR.FrmLogin()
+            f.Show()
+            f.txtAccount.Text = SampleConf.Account
+            f.txtPassword.Text = SampleConf.Password
+            f.btnLogin.PerformClick()
+            Assert.Empty(d.Messages)
+        End Using
+        Return Application.OpenForms.OfType(Of DBR.frmDBR).Single()
+    End Function
+
+    ''' <summary>
+    ''' Disposes of the main window once Home's worker, which reads the row counts through OdbcInfo
+    ''' with this test's configuration, has ended.
+    ''' </summary>
+    Friend Sub Close(ByVal main As DBR.frmDBR)
+        For Each home As Home.frmHome In main.MdiChildren.OfType(Of Home.frmHome)
+            Dim worker = CType(GetType(Home.frmHome).GetField("wt", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(home), ComponentModel.BackgroundWorker)
+            WaitFor(Function() worker Is Nothing OrElse Not worker.IsBusy)
+        Next
+        main.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Lets the program's events run until done() holds, 30 seconds at most.
+    ''' </summary>
+    Friend Function WaitFor(ByVal done As Func(Of Boolean)) As Boolean
+        Dim until As Date = Date.Now.AddSeconds(30)
+        While Not done()
+            If Date.Now > until Then Return False
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+        Return True
+    End Function
+End Module
