@@ -2,7 +2,8 @@
 # Windows paths in the code, the unixODBC driver list and the registry stand-in of stubs/.
 STUBS="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
 export MONO_IOMAP=all
-export ODBCSYSINI="$STUBS/odbc"
+# The unixODBC driver list that the build writes to app/ from stubs/odbc/odbcinst.ini.
+export ODBCSYSINI="$(dirname "$STUBS")/app"
 export MONO_REGISTRY_PATH="$STUBS/registry"
 export DISPLAY="${DISPLAY:-:99}"
 # An X server for the windows: Xvfb on $DISPLAY unless one answers there already.

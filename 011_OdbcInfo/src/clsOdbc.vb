@@ -1600,6 +1600,12 @@ Public Class clsOdbc
 
                 '***** MySQL　または　PostgreSQL の場合 *****
                 If (isRdbmsMySql() Or isRdbmsPostgreSql()) Then
+                    ' "0 DATA_LEN1" reads as Int32, which LONGTEXT's length (4294967295) overflows.
+                    Dim wide As DataTable = _host.DataTable.Clone()
+                    wide.Columns("DATA_LEN1").DataType = GetType(Long)
+                    wide.Columns("DATA_LEN2").DataType = GetType(Long)
+                    wide.Load(_host.DataTable.CreateDataReader())
+                    _host.DataTable = wide
 
                     With _host.DataTable
                         For row = 0 To .Rows.Count - 1
@@ -1718,7 +1724,7 @@ Public Class clsOdbc
                                 meta = {m_ObjName,
                                         rowV.Item("indexname"),
                                         If(rowV.Item("indexname").ToString.Contains("_pkey"), "P", ""),
-                                        keys(keynum).Replace("""", ""),
+                                        keys(keynum).Replace("""", "").Trim(),
                                         keynum + 1}
                                 _host.DataTable.Rows.Add(meta)
                             Next

@@ -108,7 +108,7 @@ Public Class Session
     ''' para must hold at least three items, which frmSession reads as user ID, password and config
     ''' password; fewer items throw there.
     ''' </summary>
-    Public Function Run(ByRef para As System.Collections.ArrayList) As Integer
+    Public Function Run(ByRef para As System.Collections.ArrayList) As Integer Implements plugin.IPlugin.Run
 
         ' Only these five database products have a session listing; any other shows the error and
         ' skips the dialog.

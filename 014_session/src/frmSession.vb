@@ -31,7 +31,7 @@ Public Class frmSession
 
     Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
 
-        pProgress.ShowMessage(ProgressWindow.LockType.UseThread)
+        pProgress.ShowMessage(ProgressWindow.LockType.None)
 
         ' Item order is what OdbcInfo reads: three credentials, then function code, string
         ' argument, start lock and end lock values.

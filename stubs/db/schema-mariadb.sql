@@ -17,7 +17,7 @@ CREATE TABLE employee (
     dept_id   int NULL COMMENT '部署ID',
     hire_date date NULL COMMENT '入社日',
     salary    decimal(10,0) NULL COMMENT '月給（円）',
-    note      varchar(200) NULL COMMENT '備考',
+    note      longtext NULL COMMENT '備考',
     KEY ix_employee_dept (dept_id, emp_kana),
     CONSTRAINT fk_employee_dept FOREIGN KEY (dept_id) REFERENCES department (dept_id)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4 COMMENT='社員マスタ';

@@ -51,7 +51,7 @@ wait_for PostgreSQL pg_ready
 
 pg_sql "DO \$\$BEGIN
   IF NOT EXISTS (SELECT 1 FROM pg_roles WHERE rolname = 'dbr') THEN CREATE ROLE dbr LOGIN; END IF;
-END\$\$; ALTER ROLE dbr LOGIN PASSWORD 'dbr';" || die "PostgreSQL: creating role dbr failed"
+END\$\$; ALTER ROLE dbr LOGIN PASSWORD 'dbr'; GRANT pg_read_all_settings TO dbr;" || die "PostgreSQL: creating role dbr failed"
 if [ -z "$(pg_sql "SELECT 1 FROM pg_database WHERE datname = 'dbrsample'")" ]; then
     pg_sql "CREATE DATABASE dbrsample OWNER dbr ENCODING 'UTF8' LOCALE 'C.UTF-8' TEMPLATE template0" ||
         die "PostgreSQL: creating database dbrsample failed"

@@ -37,7 +37,7 @@ Public Class LoginTests
                 Assert.True(DBR.Program.m_isAdmin)
                 ' A button is enabled only when its plug-in is loaded.
                 Assert.True(main.Btn_Home.Enabled)
-                Assert.False(main.Btn_Session.Enabled)
+                Assert.False(main.Btn_Database.Enabled)
 
                 Dim home As Home.frmHome = main.MdiChildren.OfType(Of Home.frmHome).Single()
                 Assert.Equal("ホーム", home.Text)

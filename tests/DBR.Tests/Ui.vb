@@ -73,6 +73,19 @@ Friend NotInheritable Class SampleConf
         dbr_Common.CommonModules.m_plugins = Nothing
     End Sub
 
+    ''' <summary>
+    ''' Points the configuration at the sample database on MariaDB (rdbms 3, the MySQL path).
+    ''' </summary>
+    Public Sub UseMariaDb()
+        Dim cnf As XDocument = dbr_Common.CommonModules.DecodeUsrFile(dbr_Common.CommonModules.cConfigFileName(), ConfigPassword)
+        cnf.Element("config").Element("license").Element("rdbms").Value = "3"
+        cnf.Element("config").Add(New XElement("mysql",
+            New XElement("driver", "MySQL ODBC 8.0 Unicode Driver"), New XElement("server", "127.0.0.1"), New XElement("port", "3306"),
+            New XElement("uid", "dbr"), New XElement("pwd", "dbr"), New XElement("database", "dbrsample"),
+            New XElement("connectionstring", "DRIVER={MySQL ODBC 8.0 Unicode Driver};SERVER=127.0.0.1;PORT=3306;DATABASE=dbrsample;UID=dbr;PWD=dbr")))
+        dbr_Common.CommonModules.EncodeUsrFile(cnf, dbr_Common.CommonModules.cConfigFileName(), ConfigPassword)
+    End Sub
+
     Public Shared ReadOnly Property IniFile As String
         Get
             Return dbr_Common.CommonModules.cIniFileName().Replace("\", "/")
