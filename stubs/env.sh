@@ -8,6 +8,8 @@ export MONO_REGISTRY_PATH="$STUBS/registry"
 export DISPLAY="${DISPLAY:-:99}"
 # An X server for the windows: Xvfb on $DISPLAY unless one answers there already.
 if ! xdpyinfo -display "$DISPLAY" >/dev/null 2>&1; then
-    Xvfb "$DISPLAY" -screen 0 1280x1024x24 -nolisten tcp >/dev/null 2>&1 &
+    # It keeps running after this shell: it must not hold on to the shell's other open files.
+    (for fd in /proc/self/fd/*; do n=${fd##*/}; [ "$n" -gt 2 ] && eval "exec $n>&-"; done
+     exec Xvfb "$DISPLAY" -screen 0 1280x1024x24 -nolisten tcp) >/dev/null 2>&1 &
     for _ in $(seq 50); do xdpyinfo -display "$DISPLAY" >/dev/null 2>&1 && break; sleep 0.2; done
 fi

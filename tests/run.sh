@@ -6,4 +6,4 @@ cd "$(dirname "$0")/.."
 dotnet build DBR.sln -nologo -v q
 bash stubs/db/start-db.sh
 source stubs/env.sh
-mono app/xunit.console.exe app/DBR.Tests.dll -noshadow -parallel none "$@"
+timeout -k 10 1800 mono app/xunit.console.exe app/DBR.Tests.dll -noshadow -parallel none "$@"

@@ -230,7 +230,7 @@ Public Class frmConfig_DB2
 
                     Me.Lbl_Result.Text = "接続テストは行いませんでした。"
                 Else
-                    progress.ShowMessage(ProgressWindow.LockType.NotActive)
+                    progress.ShowMessage(ProgressWindow.LockType.None)
                     If Me.ConnectODBC Then
                         Me.Lbl_Result.Text = "正常に接続出来ました。"
                     Else

@@ -286,7 +286,7 @@ Partial Class frmConfig_MSSQLServer
         Me.Label6.Name = "Label6"
         Me.Label6.Size = New System.Drawing.Size(337, 12)
         Me.Label6.TabIndex = 0
-        Me.Label6.Text = "このページは Micorosoft SQL Server のサーバー名などを入力します。"
+        Me.Label6.Text = "このページは Microsoft SQL Server のサーバー名などを入力します。"
         '
         'Panel4
         '
@@ -477,7 +477,7 @@ Partial Class frmConfig_MSSQLServer
         Me.Name = "frmConfig_MSSQLServer"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "Micorosoft SQL Server に接続する為の新規データソースを作る"
+        Me.Text = "Microsoft SQL Server に接続する為の新規データソースを作る"
         CType(Me.PictureBox4, System.ComponentModel.ISupportInitialize).EndInit()
         Me.PanelButtons.ResumeLayout(False)
         Me.Panel2.ResumeLayout(False)

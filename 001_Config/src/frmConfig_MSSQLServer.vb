@@ -362,6 +362,8 @@ Public Class frmConfig_MSSQLServer
             xConfig_Mdb.Remove()
         End If
 
+        m_ConnectionString = CreateConnectionString(True)
+
         ' Windows login saves trusted_connection and no uid/pwd. SQL Server login saves uid/pwd
         ' and no trusted_connection. Form1_Load depends on this split.
         If rdTrusted.Checked Then
@@ -393,6 +395,27 @@ Public Class frmConfig_MSSQLServer
     Private Function ConnectODBC(ByVal useDBName As Boolean) As DataTable
 
         _con = New OdbcConnection()
+
+        m_ConnectionString = CreateConnectionString(useDBName)
+
+        Try
+            _con.ConnectionString = m_ConnectionString
+            _con.Open()
+            ' The first column of sp_databases is the database name. Both callers read only column
+            ' 0.
+            Dim dt As DataTable = Me.ExecuteSQL("exec sp_databases")
+            _con.Close()
+            Return dt
+        Catch ex As Exception
+            ' Every failure ends here. The caller shows failure text or leaves the list empty.
+            Return Nothing
+        End Try
+
+    End Function
+
+    '接続文字列作成
+    Private Function CreateConnectionString(ByVal useDBName As Boolean) As String
+
         Dim csb As OdbcConnectionStringBuilder = New OdbcConnectionStringBuilder()
 
         '接続文字列設定
@@ -411,22 +434,7 @@ Public Class frmConfig_MSSQLServer
             csb.Add("PWD", Me.Txt_Password.Text)
         End If
 
-        ' Stored before Open, so even a failed attempt leaves its string here for CreateConfig to
-        ' save.
-        m_ConnectionString = csb.ConnectionString
-
-        Try
-            _con.ConnectionString = m_ConnectionString
-            _con.Open()
-            ' The first column of sp_databases is the database name. Both callers read only column
-            ' 0.
-            Dim dt As DataTable = Me.ExecuteSQL("exec sp_databases")
-            _con.Close()
-            Return dt
-        Catch ex As Exception
-            ' Every failure ends here. The caller shows failure text or leaves the list empty.
-            Return Nothing
-        End Try
+        Return csb.ConnectionString
 
     End Function
 

@@ -323,6 +323,7 @@ Public Class frmConfig_MySQL
         ' are kept. cnf is set in Form1_Load.
         Dim el As System.Xml.Linq.XElement = cnf.Element("config").Element(dbr_Common.CommonModules.GetRDBMSName())
         If el IsNot Nothing Then el.Remove()
+        m_ConnectionString = CreateConnectionString(True)
         cnf.Element("config").Add(New System.Xml.Linq.XElement(dbr_Common.CommonModules.GetRDBMSName(),
                                                                New System.Xml.Linq.XElement("driver", Cmb_Driver.Text),
                                                                New System.Xml.Linq.XElement("dsn", Txt_DataSourceName.Text),
@@ -337,6 +338,22 @@ Public Class frmConfig_MySQL
 
     Private Function ConnectODBC(ByVal useDBName As Boolean) As DataTable
         _con = New OdbcConnection
+        m_ConnectionString = CreateConnectionString(useDBName)
+
+        Try
+            _con.ConnectionString = m_ConnectionString
+            _con.Open()
+            Dim dt As DataTable = ExecuteSQL("SHOW DATABASES")
+            _con.Close()
+            Return dt
+        Catch ex As Exception
+            ' Every failure to connect or query comes back as Nothing instead of an exception;
+            ' callers treat Nothing as a failed connection or an empty database list.
+            Return Nothing
+        End Try
+    End Function
+
+    Private Function CreateConnectionString(ByVal useDBName As Boolean) As String
         Dim sb As Odbc.OdbcConnectionStringBuilder = New Odbc.OdbcConnectionStringBuilder
 
         sb.Add("DRIVER", Cmb_Driver.Text)
@@ -350,22 +367,7 @@ Public Class frmConfig_MySQL
         sb.Add("UID", Txt_UserName.Text)
         sb.Add("PWD", Txt_Password.Text)
 
-        ' The saved connectionstring is whatever the most recent call built. After ComboBox1_Enter
-        ' it has no DATABASE entry, after the connection test it has one, and if neither ran it
-        ' stays empty.
-        m_ConnectionString = sb.ConnectionString
-
-        Try
-            _con.ConnectionString = m_ConnectionString
-            _con.Open()
-            Dim dt As DataTable = ExecuteSQL("SHOW DATABASES")
-            _con.Close()
-            Return dt
-        Catch ex As Exception
-            ' Every failure to connect or query comes back as Nothing instead of an exception;
-            ' callers treat Nothing as a failed connection or an empty database list.
-            Return Nothing
-        End Try
+        Return sb.ConnectionString
     End Function
 
     ''' <summary>

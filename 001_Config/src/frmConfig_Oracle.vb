@@ -110,7 +110,7 @@ Public Class frmConfig_Oracle
         ' Nothing means no readable config. A new document with an empty config root is created so
         ' CreateConfig has a root to add to.
         If cnf IsNot Nothing Then
-            Dim orarec = cnf.Element("config").Element("oracle")
+            Dim orarec = cnf.Element("config").Element(GetRDBMSName)
 
             If orarec Is Nothing Then
                 If Cmb_Driver.Items.Count = 1 Then
@@ -222,7 +222,7 @@ Public Class frmConfig_Oracle
                     Exit Try
                 End If
 
-                pw.ShowMessage(ProgressWindow.LockType.Form)
+                pw.ShowMessage(ProgressWindow.LockType.useSetRedraw)
 
                 If ConnectODBC() Then
                     Lbl_Result.Text = "正常に接続出来ました。"

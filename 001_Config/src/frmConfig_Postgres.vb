@@ -23,8 +23,7 @@ Public Class frmConfig_Postgres
     End Enum
 
     ''' <summary>
-    ''' Stays empty until a connection test runs. If the test is skipped, CreateConfig saves an
-    ''' empty connectionstring element.
+    ''' Built from the fields by the connection test, and again by CreateConfig for saving.
     ''' </summary>
     Private m_ConnectionString As String = ""
 
@@ -244,7 +243,6 @@ Public Class frmConfig_Postgres
 
             Try
 
-                ' Skipping the test leaves m_ConnectionString at whatever the last test built.
                 If Me.RBtn_No.Checked Then
                     '接続確認しない時
                     Me.Lbl_Result.Text = "接続テストは行いませんでした。"
@@ -443,6 +441,9 @@ Public Class frmConfig_Postgres
             root.Remove()
         End If
 
+        ' ODBC接続用文字列作成
+        m_ConnectionString = CreateConnectionString()
+
         'RDBMS用の項目を追加
         cnf.Element("config").Add(New XElement(GetRDBMSName, New XElement("driver", Me.Cmb_Driver.Text), New XElement("dsn", Me.Txt_DataSourceName.Text), New XElement("description", Me.Txt_Description.Text), New XElement("server", Me.Txt_ServerName.Text), New XElement("port", Me.Txt_PortNo.Text), New XElement("uid", Me.Txt_UserName.Text), New XElement("pwd", Me.Txt_Password.Text), New XElement("database", Me.Txt_DatabaseName.Text), New XElement("connectionstring", m_ConnectionString)))
 
@@ -456,10 +457,31 @@ Public Class frmConfig_Postgres
     ''' </summary>
     ''' <remarks></remarks>
     Private Function ConnectODBC() As Boolean
-        Dim cs As OdbcConnectionStringBuilder
 
         'ODBCへ接続
         _con = New OdbcConnection
+
+        ' Stored before Open, so the saved configuration keeps the string even when the connection
+        ' fails.
+        m_ConnectionString = CreateConnectionString()
+
+        'The connection is not open.のエラー対策
+        Try
+            _con.ConnectionString = m_ConnectionString
+
+            _con.Open()
+            ConnectODBC = True
+        Catch ex As Exception
+            ConnectODBC = False
+        End Try
+
+    End Function
+
+    ''' <summary>
+    ''' ODBC接続文字列の作成
+    ''' </summary>
+    Private Function CreateConnectionString() As String
+        Dim cs As OdbcConnectionStringBuilder
 
         cs = New OdbcConnectionStringBuilder
 
@@ -472,20 +494,7 @@ Public Class frmConfig_Postgres
         cs.Add("UID", Me.Txt_UserName.Text)
         cs.Add("PWD", Me.Txt_Password.Text)
 
-        ' Stored before Open, so the saved configuration keeps the string even when the connection
-        ' fails.
-        m_ConnectionString = cs.ConnectionString
-
-        'The connection is not open.のエラー対策
-        Try
-            _con.ConnectionString = m_ConnectionString
-
-            _con.Open()
-            ConnectODBC = True
-        Catch ex As Exception
-            ConnectODBC = False
-        End Try
-
+        Return cs.ConnectionString
     End Function
 #End Region
 

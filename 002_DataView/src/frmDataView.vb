@@ -130,7 +130,7 @@ Partial Public Class frmDataView
 			.AutoGenerateColumns = True		'自動的に列を作成
 			.DataSource = _DataTable
 		End With
-		m_po = LoadPlugin("odbcinfo.dll", m_colho)
+		m_po = LoadPlugin("OdbcInfo.dll", m_colho)
 		Dim para As New ArrayList()
 		para.Add(m_LogonUser)
 		para.Add(m_LogonPass)
@@ -212,6 +212,13 @@ Partial Public Class frmDataView
 			ErrMsg(My.Resources.EditionNotEnough)
 			Return
 		End If
+		Export()
+	End Sub
+
+	''' <summary>
+	''' What the export button does in the editions that have it.
+	''' </summary>
+	Private Sub Export()
 		Dim ExcelFormat As Integer							'ファイル形式
 		Dim Records As Integer								'レコード数
 		Dim Columns As Integer								'列数
@@ -324,7 +331,7 @@ Partial Public Class frmDataView
 							End If
 						End If
 				End If
-					m_pw.ShowMessage(ProgressWindow.LockType.Parent)
+					m_pw.ShowMessage(ProgressWindow.LockType.useSetRedraw)
 					adgw.FileName = sfd.FileName
 					adgw.ExcelFormat = ExcelFormat
 					bgw.RunWorkerAsync(adgw)
@@ -344,7 +351,7 @@ Partial Public Class frmDataView
 				sfd.FileName = objInf.Name			'ファイル名
 				sfd.RestoreDirectory = True
 				If sfd.ShowDialog = Windows.Forms.DialogResult.OK Then
-					m_pw.ShowMessage(ProgressWindow.LockType.Parent)
+					m_pw.ShowMessage(ProgressWindow.LockType.useSetRedraw)
 					adgw.FileName = sfd.FileName
 					bgw.RunWorkerAsync(adgw)
 				End If
@@ -656,6 +663,13 @@ Partial Public Class frmDataView
             ErrMsg(My.Resources.EditionNotEnough)
             Exit Sub
         End If
+        Group(sender)
+    End Sub
+
+    ''' <summary>
+    ''' What the group button does in the editions that have it.
+    ''' </summary>
+    Private Sub Group(ByVal sender As Object)
 		Static fGroup As frmGroup = Nothing
 		Static _DataTableOld As DataTable = Nothing				'グループ化結果のデータテーブル
 		If fGroup Is Nothing Then
@@ -670,7 +684,7 @@ Partial Public Class frmDataView
 				fSort = Nothing
                 'DataTable を使用したグループ化
                 Dim m_pw As ProgressWindow = New ProgressWindow(Me.MdiParent)
-                m_pw.ShowMessage(ProgressWindow.LockType.Parent)
+                m_pw.ShowMessage(ProgressWindow.LockType.useSetRedraw)
                 _DataTableOld = New DataTable
 
 				Dim grp As String = ""
@@ -678,22 +692,23 @@ Partial Public Class frmDataView
                 Dim sumg As New ArrayList								'集計対象項目
 				If fGroup.GroupBox1.Enabled And fGroup.cmbCols1.SelectedValue <> "" Then
 					grp += "," + fGroup.cmbCols1.SelectedValue + " ASC"
-					_DataTableOld.Columns.Add(fGroup.cmbCols1.Text, GetType(System.String))
+					_DataTableOld.Columns.Add(fGroup.cmbCols1.SelectedValue, GetType(System.String)).Caption = fGroup.cmbCols1.Text
                     grg.Add(fGroup.cmbCols1.SelectedValue)
 				End If
 				If fGroup.GroupBox2.Enabled And fGroup.cmbCols2.SelectedValue <> "" Then
-					' The duplicate check is done on the display text. A second or third key equal
-					' to an earlier one is ignored, so each key column exists only once.
-					If Not _DataTableOld.Columns.Contains(fGroup.cmbCols2.Text) Then
+					' Key columns take the source column's name (the numeric columns below are
+					' checked against it) and its caption. A second or third key equal to an
+					' earlier one is ignored, so each key column exists only once.
+					If Not _DataTableOld.Columns.Contains(fGroup.cmbCols2.SelectedValue) Then
                         grp += "," + fGroup.cmbCols2.SelectedValue + " ASC"
-                        _DataTableOld.Columns.Add(fGroup.cmbCols2.Text, GetType(System.String))
+                        _DataTableOld.Columns.Add(fGroup.cmbCols2.SelectedValue, GetType(System.String)).Caption = fGroup.cmbCols2.Text
                         grg.Add(fGroup.cmbCols2.SelectedValue)
                     End If
 				End If
 				If fGroup.GroupBox3.Enabled And fGroup.cmbCols3.SelectedValue <> "" Then
-					If Not _DataTableOld.Columns.Contains(fGroup.cmbCols3.Text) Then
+					If Not _DataTableOld.Columns.Contains(fGroup.cmbCols3.SelectedValue) Then
                         grp += "," + fGroup.cmbCols3.SelectedValue + " ASC"
-                        _DataTableOld.Columns.Add(fGroup.cmbCols3.Text, GetType(System.String))
+                        _DataTableOld.Columns.Add(fGroup.cmbCols3.SelectedValue, GetType(System.String)).Caption = fGroup.cmbCols3.Text
                         grg.Add(fGroup.cmbCols3.SelectedValue)
                     End If
 				End If
@@ -992,6 +1007,13 @@ Partial Public Class frmDataView
 			ErrMsg(My.Resources.EditionNotEnough)
 			Exit Sub
 		End If
+		Describe()
+	End Sub
+
+	''' <summary>
+	''' What the definition button does in the edition that has it.
+	''' </summary>
+	Private Sub Describe()
 		If isRdbmsPostgreSql() AndAlso objInf.Type = ObjectInfo.ObjectType.View Then
             ErrMsg(My.Resources.ErrorCantPgViewDef)
             Exit Sub
@@ -1008,7 +1030,7 @@ Partial Public Class frmDataView
         sfd.RestoreDirectory = True
         If sfd.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             System.Windows.Forms.Application.DoEvents()
-            m_pw.ShowMessage(ProgressWindow.LockType.Parent)
+            m_pw.ShowMessage(ProgressWindow.LockType.useSetRedraw)
             Dim ex As New ExcelCOM(m_LogonUser, m_LogonPass, m_ConfigPass, 0)
             Dim ErrM As String
             ' An empty string means success; anything else is the message to show.

@@ -102,7 +102,7 @@ Public Class frmReport
     Private Sub MakeListView()
         ' The progress window, host and plugin are created once and reused on every refresh.
         If m_pr Is Nothing Then m_pr = New ProgressWindow(Me)
-        m_pr.ShowMessage(ProgressWindow.LockType.SemiLocked)
+        m_pr.ShowMessage(ProgressWindow.LockType.useSetRedraw)
 
         If m_ho Is Nothing Then m_ho = New WorkerThreadHost
         If m_po Is Nothing Then m_po = LoadPlugin("OdbcInfo.dll", m_ho)
@@ -200,7 +200,7 @@ Public Class frmReport
                         If Not FilterChecked(tsb_Synonym) Then Continue For
                     End If
 
-                    Dim obj As ListViewItem = .Items.Add(object_name)
+                    Dim obj As ListViewItem = ListView1.Items.Add(object_name)
                     ' Relies on the image list order set in SetupImageList.
                     obj.ImageIndex = object_type
                     ' The export workers read SubItems(1) back through typeS2N and SubItems(5) as
@@ -342,7 +342,7 @@ Public Class frmReport
         If sfd.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             Dim pw As New ProgressWindow(Me)
             ' メッセージウィンドウを表示する
-            pw.ShowMessage(ProgressWindow.LockType.SemiLocked)
+            pw.ShowMessage(ProgressWindow.LockType.useSetRedraw)
 
             Dim bw As New BackgroundWorker
             With bw
@@ -463,7 +463,7 @@ Public Class frmReport
         If sfd.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             Dim pw As New ProgressWindow(Me)
             ' メッセージウィンドウを表示する
-            pw.ShowMessage(ProgressWindow.LockType.SemiLocked)
+            pw.ShowMessage(ProgressWindow.LockType.useSetRedraw)
 
             Dim bw As New BackgroundWorker
             With bw

@@ -194,7 +194,7 @@ Public Class frmMainte
         If Me.m_pr Is Nothing Then
             Me.m_pr = New dbr_Common.ProgressWindow(Me)
         End If
-        Me.m_pr.ShowMessage(dbr_Common.ProgressWindow.LockType.All)
+        Me.m_pr.ShowMessage(dbr_Common.ProgressWindow.LockType.useSetRedraw)
 
         If Me.m_ho Is Nothing Then
             Me.m_ho = New dbr_Common.WorkerThreadHost

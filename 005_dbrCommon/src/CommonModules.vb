@@ -804,6 +804,15 @@ Public Module CommonModules
         Return n
     End Function
 
+    ''' <summary>
+    ''' The type numbers that typeS2N returns (ROOT 0 … SCRIPT 5).
+    ''' </summary>
+    Public Enum typeN As Integer
+        Table = 2
+        View = 3
+        Synonym = 4
+    End Enum
+
 
     ''' <summary>
     ''' Returns a copy blended toward Backcolor by ratio percent, keeping alpha. Example: channel 0,
@@ -1052,7 +1061,7 @@ Public Module CommonModules
                     WriteTraceLogE(ex)
                 End Try
                 Try
-                    Marshal.FinalReleaseComObject(xls)
+                    RCO(xls)
                 Catch ex As Exception
                     WriteTraceLogE(ex)
                 End Try
@@ -1064,7 +1073,7 @@ Public Module CommonModules
     <DebuggerStepThrough()> _
     Public Sub RCO(Of t)(ByRef o As t)
         If o Is Nothing = False Then
-            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(o)
+            If Marshal.IsComObject(o) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(o)
             o = Nothing
         End If
     End Sub

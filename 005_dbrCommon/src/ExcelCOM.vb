@@ -112,31 +112,31 @@ Public Class ExcelCOM
                 End With
                 ' Each RangeData(...) call returns a new COM reference. Releasing it straight away
                 ' stops references piling up and keeping the Excel process alive.
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+                RCO(xlCell)
                 '2.項目
                 xlCell = RangeData(8 + i1, 2)
                 With xlCell
                     .Value = dtDesc.Rows(i1).Item("COLUMN_NAME").ToString
                 End With
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+                RCO(xlCell)
                 '3.型
                 xlCell = RangeData(8 + i1, 3)
                 With xlCell
                     .Value = dtDesc.Rows(i1).Item("DATA_TYPE").ToString
                 End With
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+                RCO(xlCell)
                 '4.長さ
                 xlCell = RangeData(8 + i1, 4)
                 With xlCell
                     .Value = dtDesc.Rows(i1).Item("DATA_LEN1").ToString
                 End With
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+                RCO(xlCell)
                 '5.小数点以下桁数
                 xlCell = RangeData(8 + i1, 5)
                 With xlCell
                     .Value = dtDesc.Rows(i1).Item("DATA_LEN2").ToString
                 End With
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+                RCO(xlCell)
                 '6.NULL許可
                 Dim NULLABLE As String = dtDesc.Rows(i1).Item("NULLABLE").ToString
                 xlCell = RangeData(8 + i1, 6)
@@ -145,13 +145,13 @@ Public Class ExcelCOM
                     ' cell empty.
                     .Value = IIf(NULLABLE = "N", "○", "")
                 End With
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+                RCO(xlCell)
                 '7.主キー
                 xlCell = RangeData(8 + i1, 7)
                 With xlCell
                     .Value = dtDesc.Rows(i1).Item("PK_INDEX").ToString
                 End With
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+                RCO(xlCell)
                 '8.初期値
                 xlCell = RangeData(8 + i1, 8)
                 With xlCell
@@ -159,56 +159,56 @@ Public Class ExcelCOM
                     ' still shows that apostrophe.
                     .Value = addq(dtDesc.Rows(i1).Item("DATA_DEFAULT").ToString)
                 End With
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+                RCO(xlCell)
                 '9.備考
                 xlCell = RangeData(8 + i1, 9)
                 With xlCell
                     .Value = dtDesc.Rows(i1).Item("COMMENTS").ToString
                 End With
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+                RCO(xlCell)
             Next
             xlCell = RangeData(3, 2)
             With xlCell
                 .Value = dtTable.Rows(0).Item("DB_NAME").ToString
             End With
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+            RCO(xlCell)
             xlCell = RangeData(3, 3)
             With xlCell
                 .Value = dtTable.Rows(0).Item("SCHEMA").ToString
             End With
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+            RCO(xlCell)
             xlCell = RangeData(2, 11)
             With xlCell
                 .Value = dtTable.Rows(0).Item("CREATED").ToString
             End With
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+            RCO(xlCell)
             xlCell = RangeData(3, 11)
             With xlCell
                 .Value = dtTable.Rows(0).Item("LAST_DDL_TIME").ToString
             End With
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+            RCO(xlCell)
             xlCell = RangeData(5, 2)
             With xlCell
                 .Value = objinf.Object
             End With
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+            RCO(xlCell)
             xlCell = RangeData(5, 3)
             With xlCell
                 .Value = dtTable.Rows(0).Item("COMMENTS").ToString
             End With
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+            RCO(xlCell)
             xlCell = RangeData(4, 9)
             With xlCell
                 .Value = dtTable.Rows(0).Item("TYPE").ToString
             End With
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+            RCO(xlCell)
             xlCell = RangeData(4, 11)
             With xlCell
                 ' If the user file cannot be read or lacks user/login/name, the exception goes to
                 ' the Catch, and the whole description fails with no file saved.
                 .Value = DecodeUsrFile(GetUserFileName(m_LogonUser), m_LogonPass).Element("user").Element("login").Element("name").Value
             End With
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+            RCO(xlCell)
             xlCell = RangeData(5, 11)
             With xlCell
                 .Value = Date.Now.ToString("yyyy-MM-dd HH:mm:ss")
@@ -236,19 +236,19 @@ Public Class ExcelCOM
                     With xlCell
                         .Value = p
                     End With
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+                    RCO(xlCell)
                     '9.備考
                     xlCell = RangeData(s, 9)
                     With xlCell
                         .Value = pp
                     End With
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+                    RCO(xlCell)
                     '3.型
                     xlCell = RangeData(s, 3)
                     With xlCell
                         .Value = "索引"
                     End With
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+                    RCO(xlCell)
                     ' ct holds the CONSTRAINT_TYPE of the group's last row. "P" overwrites 索引 with
                     ' 主キー in the same cell and moves one extra row down.
                     If ct = "P" Then
@@ -256,7 +256,7 @@ Public Class ExcelCOM
                         With xlCell
                             .Value = "主キー"
                         End With
-                        System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+                        RCO(xlCell)
                         s += 1
                     End If
                     pp = ""
@@ -280,25 +280,25 @@ Public Class ExcelCOM
                 With xlCell
                     .Value = p
                 End With
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+                RCO(xlCell)
                 '9.備考
                 xlCell = RangeData(s, 9)
                 With xlCell
                     .Value = pp
                 End With
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+                RCO(xlCell)
                 '3.型
                 xlCell = RangeData(s, 3)
                 With xlCell
                     .Value = "索引"
                 End With
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+                RCO(xlCell)
                 If ct = "P" Then
                     xlCell = RangeData(s, 3)
                     With xlCell
                         .Value = "主キー"
                     End With
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(xlCell)
+                    RCO(xlCell)
                 End If
             End If
 
@@ -314,7 +314,7 @@ Public Class ExcelCOM
 
                 xlSBook.SaveAs(FileName, CInt(xlSBook.FileFormat))
                 xlSBook.Close()
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlSBook)
+                RCO(xlSBook)
 
             End If
 
@@ -487,7 +487,7 @@ Public Class ExcelCOM
                 Catch ex As Exception
                     If Not (xlApp Is Nothing) Then
                         xlApp.Quit()
-                        System.Runtime.InteropServices.Marshal.ReleaseComObject(xlApp)
+                        RCO(xlApp)
                     End If
 
                     Return "Excel が起動できません"
@@ -596,7 +596,7 @@ Public Class ExcelCOM
         Catch ex As Exception
             If Not (xlApp Is Nothing) Then
                 xlApp.Quit()
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlApp)
+                RCO(xlApp)
             End If
 
             Return False

@@ -82,7 +82,7 @@ Public Class frmAddRemove
         m_parent = Parent
         ' The plugin gets this form as its host, so it reaches DataTable and the other host
         ' members through these properties.
-        m_op = LoadPlugin("Odbcinfo.dll", Me)
+        m_op = LoadPlugin("OdbcInfo.dll", Me)
         _progress = New dbr_Common.ProgressWindow(Me)
     End Sub
 
@@ -171,7 +171,7 @@ Public Class frmAddRemove
 
     ' Viewの生成
     Private Sub CreateListView()
-        _progress.ShowMessage(dbr_Common.ProgressWindow.LockType.Form)
+        _progress.ShowMessage(dbr_Common.ProgressWindow.LockType.useSetRedraw)
 
         Dim para As New ArrayList
         para.Add(m_LogonUser)
@@ -211,7 +211,7 @@ Public Class frmAddRemove
             finfo = New System.IO.FileInfo(val)
             tmpRs(0) = IO.Path.GetFileName(val)
             tmpRs(1) = "スクリプト"
-            tmpRs(2) = "VAILD"
+            tmpRs(2) = "VALID"
             tmpRs(3) = finfo.CreationTime
             tmpRs(4) = finfo.LastWriteTime
             tmpRs(5) = tmpRs(0)

@@ -90,7 +90,7 @@ Public Class frmEditAccept
     Private Sub frmEditAccept_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Icon = ApplicationIcon()
         Me.Hide()
-        m_progress.ShowMessage(LockType.Window)
+        m_progress.ShowMessage(LockType.useSetRedraw)
 
         ' Layout and view state are stored in m_Parent.m_usr under the form name, and saved back
         ' in frmEditAccept_FormClosing.
@@ -249,7 +249,7 @@ Public Class frmEditAccept
     ''' </summary>
     Private Sub MakeListView()
 
-        m_progress.ShowMessage(LockType.Window)
+        m_progress.ShowMessage(LockType.useSetRedraw)
         Me.Refresh()
 
         ' The sorter is dropped first so the rebuild is not sorted item by item.

@@ -155,7 +155,7 @@ Public Class frmMenu
         Me.Refresh()
 
         'データの更新
-        Me.m_pw.ShowMessage(ProgressWindow.LockType.MODAL_DISPLEY)
+        Me.m_pw.ShowMessage(ProgressWindow.LockType.useSetRedraw)
         ' After the refresh, Nodes(0) is always the root "ユーザー" node and its children are the
         ' accounts.
         Call RefreshTree()
@@ -460,7 +460,7 @@ Public Class frmMenu
         ' rebuilding here would replace the items being dragged.
         If Me.m_MouseDownPoint = Point.Empty Then
             ' 通常のノード選択
-            Me.m_pw.ShowMessage(ProgressWindow.LockType.MODELESS_DISPLEY)
+            Me.m_pw.ShowMessage(ProgressWindow.LockType.None)
             Call MakeListView()
             Me.m_pw.HideMessage()
         Else
@@ -472,7 +472,7 @@ Public Class frmMenu
     Private Sub ToolSt_Btn_TableFilter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
                             Handles ToolSt_Btn_TableFilter.Click, ToolSt_Btn_QueryFilter.Click, ToolSt_Btn_SynonymFilter.Click, ToolSt_Btn_Search.Click, ToolSt_Btn_ScriptFilter.Click
 
-        Me.m_pw.ShowMessage(ProgressWindow.LockType.MODELESS_DISPLEY)
+        Me.m_pw.ShowMessage(ProgressWindow.LockType.None)
         Call MakeListView()
         Me.m_pw.HideMessage()
     End Sub
@@ -487,7 +487,7 @@ Public Class frmMenu
             Exit Sub
         End If
 
-        Me.m_pw.ShowMessage(ProgressWindow.LockType.MODELESS_DISPLEY)
+        Me.m_pw.ShowMessage(ProgressWindow.LockType.None)
         Call MakeListView()
         Me.m_pw.HideMessage()
 
@@ -525,10 +525,10 @@ Public Class frmMenu
             Exit Sub
         End If
 
-        Me.m_pw.ShowMessage(ProgressWindow.LockType.MODELESS_DISPLEY)
+        Me.m_pw.ShowMessage(ProgressWindow.LockType.None)
 
-        ' The new name goes to every menu element with a matching object name. It changes only
-        ' the node's document; nothing is written to the file here.
+        ' The new name goes to every menu element with a matching object name, and each changed
+        ' account is saved to its file.
         If Not Me.TreeView1.SelectedNode.Parent Is Nothing Then
             'ノードが選択されている時は、カレントノード以下全てを表示する
             For Each pEle As XElement In CType(Me.TreeView1.SelectedNode.Tag, XDocument).Element("user").Elements("menu")
@@ -537,6 +537,7 @@ Public Class frmMenu
                     pEle.Element("name").Value = e.Label
                 End If
             Next
+            Call EncodeUsrFile(CType(Me.TreeView1.SelectedNode.Tag, XDocument), GetUserFileName(GetLoginInfo(Me.TreeView1.SelectedNode.Tag, "account")), "")
 
         Else
             ' ノードが選択されていない時は、すべて表示する
@@ -547,6 +548,7 @@ Public Class frmMenu
                         pEle.Element("name").Value = e.Label
                     End If
                 Next
+                Call EncodeUsrFile(CType(Tn.Tag, XDocument), GetUserFileName(GetLoginInfo(Tn.Tag, "account")), "")
             Next
 
         End If
@@ -927,7 +929,7 @@ Public Class frmMenu
 
         If result = Windows.Forms.DialogResult.OK Then
             Me.Refresh()
-            Me.m_pw.ShowMessage(ProgressWindow.LockType.MODELESS_DISPLEY)
+            Me.m_pw.ShowMessage(ProgressWindow.LockType.None)
 
             ' With the root selected, every account gets the same changes.
             If Not Me.TreeView1.SelectedNode.Parent Is Nothing Then
@@ -957,7 +959,7 @@ Public Class frmMenu
 
         If result = Windows.Forms.DialogResult.OK Then
             Me.Refresh()
-            Me.m_pw.ShowMessage(ProgressWindow.LockType.MODELESS_DISPLEY)
+            Me.m_pw.ShowMessage(ProgressWindow.LockType.None)
 
             For Each Tn As TreeNode In f.TreeView1.Nodes(0).Nodes
                 ' Only accounts marked with StateImageIndex 1 in the dialog are updated.

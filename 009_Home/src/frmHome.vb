@@ -597,6 +597,8 @@ Public Class frmHome
         TreeView1.Nodes(0).ExpandAll()
         TreeView1.SelectedNode = TreeView1.Nodes(0)
         TreeView1.Select()
+        ' Mono leaves the keyboard with a disposed list that had the focus, unless the tree takes it.
+        TreeView1.Focus()
 
         TreeView1.EndUpdate()
 
@@ -792,6 +794,16 @@ Public Class frmHome
         Return ret
     End Function
 
+    ''' <summary>
+    ''' The item of the search list's source list (its Tag) with the same id as the search item li.
+    ''' </summary>
+    Private Function FindSourceItem(ByVal li As ListViewItem) As ListViewItem
+        For Each s As ListViewItem In li.ListView.Tag.Items
+            If s.Tag.id = li.Tag.id Then Return s
+        Next
+        Return Nothing
+    End Function
+
     Private Function FindTreeNodeFromListView(ByVal lv As ListView) As TreeNode
         For Each n As TreeNode In GetAllNodes(TreeView1.Nodes)
             Dim ti As tvNodeInfo = n.Tag
@@ -819,11 +831,6 @@ Public Class frmHome
         If m_ni.o.Type = 0 Or m_ni.o.Type = 1 Then
             'ユーザーの場合、フォルダの場合
             n = FindTreeNodeFromListItemTag(m_ni)
-            If n Is Nothing Then
-                ' In the search list the id is an index into the source list (lv.Tag), so the
-                ' source item's tag is used to find the node.
-                n = FindTreeNodeFromListItemTag(lv.Tag.Items(lv.SelectedItems(0).Tag.id).tag)
-            End If
             TreeView1.SelectedNode = n
             Exit Sub
         End If
@@ -1291,6 +1298,9 @@ Public Class frmHome
                     li.Tag = t
                 End If
             End If
+        ElseIf e.Label = "" Then
+            ' A cancelled (Nothing) or emptied label keeps the old name.
+            e.CancelEdit = True
         Else
             t.o.Name = e.Label
             li.Tag = t
@@ -1374,7 +1384,7 @@ Public Class frmHome
             Exit Sub
         End If
         ' Children first, so every nested folder's list is disposed and removed from m_Lvs.
-        For Each c As TreeNode In n.Nodes
+        For Each c As TreeNode In New ArrayList(n.Nodes)
             DeleteByTreeView(c)
         Next
         m_Lvs(cKey(n.Tag.id)).Dispose()
@@ -1405,9 +1415,9 @@ Public Class frmHome
                 li.Remove()
             Case 2, 3, 4, 5
                 If isSaerching Then
-                    ' In the search list, Tag is the source list and the id is the item's index
-                    ' there, so the source item is removed as well.
-                    DirectCast(li.ListView.Tag, ListView).Items(li.Tag.id).Remove()
+                    ' In the search list, Tag is the source list, so the source item is removed
+                    ' as well.
+                    FindSourceItem(li).Remove()
                 End If
                 li.Remove()
         End Select
@@ -1476,9 +1486,9 @@ Public Class frmHome
                         If kv.Key = "SEARCH" Then
                             ' From the search list the source item is stored, so paste acts on the
                             ' real item, and both icons are faded.
-                            m_ClipBoardItems.Add(li.ListView.Tag.Items(li.Tag.id))
+                            m_ClipBoardItems.Add(FindSourceItem(li))
                             If bIsCut Then
-                                li.ListView.Tag.Items(li.Tag.id).imageindex += m_UsuiOffset
+                                FindSourceItem(li).ImageIndex += m_UsuiOffset
                                 li.ImageIndex += m_UsuiOffset
                             End If
                         Else
@@ -1533,12 +1543,18 @@ Public Class frmHome
                     Dim n As TreeNode = FindTreeNodeFromListView(kv.Value)
                     If TypeOf m_ClipBoardItems(0) Is TreeNode Then
                         PasteTree2Tree(n, bIsCut)
-                        Debugger.Break()
                     Else
                         PasteList2Tree(n, bIsCut)
                     End If
                 End If
             Next
+        End If
+
+        ' A refused paste leaves the clipboard filled: nothing is saved or rebuilt, so its nodes and
+        ' items stay valid for another paste.
+        If m_ClipBoardItems.Count > 0 Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
         End If
 
         TreeView1.SuspendLayout()
@@ -1793,13 +1809,9 @@ Public Class frmHome
                     For Each i As ListViewItem In lv.Items
                         ' Case-insensitive substring match on the name or the object name.
                         If i.Text.IndexOf(ToolSt_Txt_Search.Text, StringComparison.CurrentCultureIgnoreCase) >= 0 OrElse i.SubItems(1).Text.IndexOf(ToolSt_Txt_Search.Text, StringComparison.CurrentCultureIgnoreCase) >= 0 Then
-                            Dim item = m_Lvs("SEARCH").Items.Add(i.Clone)
-                            Dim ti As tvNodeInfo = item.Tag
-                            ' The clone's id is replaced by the index of its source item. Delete,
-                            ' cut and double-click use that index with the search list's Tag,
+                            ' The clone keeps the id of its source item in the search list's Tag,
                             ' which is the source list.
-                            ti.id = i.Index
-                            item.Tag = ti
+                            m_Lvs("SEARCH").Items.Add(i.Clone)
                         End If
                     Next
                     m_Lvs("SEARCH").Tag = lv

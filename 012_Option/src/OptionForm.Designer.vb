@@ -96,6 +96,9 @@ Partial Class OptionForm
         Me.lbl_FontName.Size = New System.Drawing.Size(40, 14)
         Me.lbl_FontName.TabIndex = 15
         Me.lbl_FontName.Text = "Label7"
+        ' Mono's TextRenderer measures Japanese text too low for these bordered auto-sized labels,
+        ' which then show no text; GDI+ measures it right.
+        Me.lbl_FontName.UseCompatibleTextRendering = True
         '
         'lbl_FontStyle
         '
@@ -106,6 +109,7 @@ Partial Class OptionForm
         Me.lbl_FontStyle.Size = New System.Drawing.Size(40, 14)
         Me.lbl_FontStyle.TabIndex = 16
         Me.lbl_FontStyle.Text = "Label7"
+        Me.lbl_FontStyle.UseCompatibleTextRendering = True
         '
         'lbl_FontSize
         '
@@ -116,6 +120,7 @@ Partial Class OptionForm
         Me.lbl_FontSize.Size = New System.Drawing.Size(40, 14)
         Me.lbl_FontSize.TabIndex = 17
         Me.lbl_FontSize.Text = "Label7"
+        Me.lbl_FontSize.UseCompatibleTextRendering = True
         '
         'Button2
         '

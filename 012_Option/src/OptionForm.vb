@@ -93,13 +93,9 @@ Public Class OptionForm
 
         '初期値の設定
 
-        Dim appPath As String = Application.ExecutablePath
-        ' The INI is named after the executable in the same folder, so X\tool.exe uses X\tool.ini.
-        m_iniFileName = _
-        System.IO.Path.GetDirectoryName(appPath) & _
-        "\" & _
-        System.IO.Path.GetFileNameWithoutExtension(appPath) & _
-        ".ini"
+        ' The dbr.ini beside the executable, the file DbrIni reads (DBR.ini is another file where
+        ' names are case-sensitive).
+        m_iniFileName = CommonModules.cIniFileName()
 
         ' Eight slots for seven colours; the last stays white.
         Dim ic(7) As Integer

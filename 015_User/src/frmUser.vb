@@ -437,13 +437,14 @@ Public Class frmUser
     End Sub
 
     Private Sub ToolSt_Update_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolSt_Update.Click
-        Dim strUpdateID As String = TreeView1.SelectedNode.Name
+        Dim strUpdateID As String
         Dim LoginAccountXDoc As XDocument
         Dim UpdateAccountXDoc As XDocument
 
-        If TreeView1.SelectedNode.Parent Is Nothing Then
+        If TreeView1.SelectedNode Is Nothing OrElse TreeView1.SelectedNode.Parent Is Nothing Then
             Exit Sub
         End If
+        strUpdateID = TreeView1.SelectedNode.Name
 
         If Txt_Account.Text = "" Then
             ErrMsg(My.Resources.ErrEmptyAccount)
@@ -637,12 +638,11 @@ Public Class frmUser
         Dim strDeleteID As String
         Dim LoginAccountXDoc As XDocument
 
-        strDeleteID = TreeView1.SelectedNode.Name
-
-        If TreeView1.SelectedNode.Parent Is Nothing Then
+        If TreeView1.SelectedNode Is Nothing OrElse TreeView1.SelectedNode.Parent Is Nothing Then
             ErrMsg(My.Resources.CantDeleteNotSelected)
             Exit Sub
         End If
+        strDeleteID = TreeView1.SelectedNode.Name
 
         ' The logged-in account cannot be removed, because its file holds the PassList.
         If strDeleteID = m_LoginUser Then
@@ -820,6 +820,7 @@ Public Class frmUser
                 If IO.File.Exists(f2) Then
                     If bAllYes = False Then
                         If AskOverWrite(f, f2, My.Resources.img_32x32_Import) <> Windows.Forms.DialogResult.Yes Then
+                            If bCalcelled = True Then Exit For
                             Continue For
                         End If
                     End If
@@ -857,6 +858,7 @@ Public Class frmUser
                 If IO.File.Exists(f2) Then
                     If bAllYes = False Then
                         If AskOverWrite(f, f2, My.Resources.img_32x32_Export) <> Windows.Forms.DialogResult.Yes Then
+                            If bCalcelled = True Then Exit For
                             Continue For
                         End If
                     End If
@@ -881,8 +883,8 @@ Public Class frmUser
     Private bCalcelled As Boolean = False
 
     ''' <summary>
-    ''' The caller resets both flags before each batch. Ignore sets bAllYes, so later existing files
-    ''' are not asked about. Cancel sets bCalcelled.
+    ''' The caller resets both flags before each batch. Ignore sets bAllYes and returns Yes, so this
+    ''' file is copied and later existing files are not asked about. Cancel sets bCalcelled.
     ''' </summary>
     Private Function AskOverWrite(ByVal src As String, ByVal dst As String, ByVal img As Image) As System.Windows.Forms.DialogResult
         Dim dlg As New frmOverWrite(src, dst, img)
@@ -891,6 +893,7 @@ Public Class frmUser
 
         If ans = Windows.Forms.DialogResult.Ignore Then
             bAllYes = True
+            ans = Windows.Forms.DialogResult.Yes
         End If
 
         If ans = Windows.Forms.DialogResult.Cancel Then

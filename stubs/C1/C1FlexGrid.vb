@@ -19,6 +19,10 @@ Namespace C1.Win.C1FlexGrid
         RightCenter
     End Enum
 
+    Public Enum FileFormatEnum
+        TextComma
+    End Enum
+
     Public Enum AllowResizingEnum
         None
         Columns
@@ -32,6 +36,10 @@ Namespace C1.Win.C1FlexGrid
 
         Private ReadOnly m_Cols As ColumnCollection
         Private ReadOnly m_Rows As RowCollection
+        ''' <summary>
+        ''' The row captions by row index: the grid makes its rows anew when it is bound or shown.
+        ''' </summary>
+        Friend ReadOnly RowCaptions As New Dictionary(Of Integer, String)
 
         Public Sub New()
             m_Cols = New ColumnCollection(Me)
@@ -43,6 +51,10 @@ Namespace C1.Win.C1FlexGrid
 
         Public Property ColumnInfo As String
         Public Property StyleInfo As String
+        ''' <summary>
+        ''' Whether the grid filters its rows; the filter values come from a FilterRow.
+        ''' </summary>
+        Public Property AllowFiltering As Boolean
 
         Public Property AllowEditing As Boolean
             Get
@@ -100,6 +112,9 @@ Namespace C1.Win.C1FlexGrid
         ''' The header takes the bound column's caption, as the real grid shows it.
         ''' </summary>
         Protected Overrides Sub OnDataBindingComplete(e As DataGridViewBindingCompleteEventArgs)
+            For Each pair As KeyValuePair(Of Integer, String) In RowCaptions
+                If pair.Key < MyBase.Rows.Count Then MyBase.Rows(pair.Key).HeaderCell.Value = pair.Value
+            Next
             Dim dt As DataTable = BoundTable
             If dt IsNot Nothing Then
                 For Each c As DataGridViewColumn In Columns
@@ -168,6 +183,23 @@ Namespace C1.Win.C1FlexGrid
                 w.WriteEndElement()
             End Using
         End Sub
+
+        ''' <summary>
+        ''' Writes the rows (not the captions) as comma-separated text in the given encoding; a value
+        ''' holding a comma, a quote or a line break is quoted.
+        ''' </summary>
+        Public Sub SaveGrid(ByVal fileName As String, ByVal format As FileFormatEnum, ByVal flags As FileFlags, ByVal encoding As System.Text.Encoding)
+            Using w As New IO.StreamWriter(fileName, False, encoding)
+                For Each values As Object() In Lines(flags)
+                    w.WriteLine(String.Join(",", values.Select(Function(v) CsvField(If(IsDBNull(v) OrElse v Is Nothing, "", v.ToString())))))
+                Next
+            End Using
+        End Sub
+
+        Private Shared Function CsvField(ByVal s As String) As String
+            If s.IndexOfAny({","c, """"c, ControlChars.Cr, ControlChars.Lf}) < 0 Then Return s
+            Return """" & s.Replace("""", """""") & """"
+        End Function
 
         ''' <summary>
         ''' The values of the grid's rows in the order shown, the hidden rows and columns left out
@@ -278,16 +310,18 @@ Namespace C1.Win.C1FlexGrid
 
         Default Public ReadOnly Property Item(ByVal index As Integer) As Row
             Get
-                Return New Row(m_Grid.GridRows(index - 1))
+                Return New Row(m_Grid, index - 1)
             End Get
         End Property
     End Class
 
     Public Class Row
-        Private ReadOnly m_Row As DataGridViewRow
+        Private ReadOnly m_Grid As C1FlexGrid
+        Private ReadOnly m_Index As Integer
 
-        Friend Sub New(ByVal row As DataGridViewRow)
-            m_Row = row
+        Friend Sub New(ByVal grid As C1FlexGrid, ByVal index As Integer)
+            m_Grid = grid
+            m_Index = index
         End Sub
 
         ''' <summary>
@@ -295,16 +329,17 @@ Namespace C1.Win.C1FlexGrid
         ''' </summary>
         Default Public ReadOnly Property Item(ByVal col As Integer) As Object
             Get
-                Return m_Row.Cells(col - 1).Value
+                Return m_Grid.GridRows(m_Index).Cells(col - 1).Value
             End Get
         End Property
 
         Public Property Caption As String
             Get
-                Return CStr(m_Row.HeaderCell.Value)
+                Return If(m_Grid.RowCaptions.ContainsKey(m_Index), m_Grid.RowCaptions(m_Index), "")
             End Get
             Set(value As String)
-                m_Row.HeaderCell.Value = value
+                m_Grid.RowCaptions(m_Index) = value
+                m_Grid.GridRows(m_Index).HeaderCell.Value = value
             End Set
         End Property
     End Class

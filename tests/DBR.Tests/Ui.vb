@@ -140,6 +140,13 @@ Friend Module Ui
     End Sub
 
     ''' <summary>
+    ''' Raises a control's event as Windows would, through its protected On... method.
+    ''' </summary>
+    Friend Sub Raise(ByVal target As Control, ByVal method As String, ByVal e As EventArgs)
+        target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
+    End Sub
+
+    ''' <summary>
     ''' Lets the program's events run until done() holds, 30 seconds at most.
     ''' </summary>
     Friend Function WaitFor(ByVal done As Func(Of Boolean)) As Boolean

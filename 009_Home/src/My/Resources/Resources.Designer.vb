@@ -65,7 +65,7 @@ Namespace My.Resources
         End Property
         
         '''<summary>
-        '''  Looks up a localized string similar to Are you sure you wish to delete {0}?.
+        '''  Looks up a localized string similar to Are you sure you wish to delete the selected objects?.
         '''</summary>
         Friend ReadOnly Property AskListItemDelete() As String
             Get

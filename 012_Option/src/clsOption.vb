@@ -1,0 +1,123 @@
+Imports plugin
+
+''' <summary>
+''' Shows the options (colours, DataView font, config folder) over the main window.
+''' </summary>
+Public Class clsOption
+    Implements IPlugin
+
+    Dim _host As IPluginHost
+    Dim _mainForm As OptionForm
+    Dim _UserId As String
+    Dim _UserPassword As String
+    Dim _ConfigPassword As String
+    Dim _Tag As Object
+    Dim _Refresh As Boolean
+    Dim _LockScreen As Boolean
+
+    Public ReadOnly Property Name() As String Implements plugin.IPlugin.Name
+        Get
+            Return "Option"
+        End Get
+    End Property
+
+    Public ReadOnly Property Description() As String Implements plugin.IPlugin.Description
+        Get
+            Return "オプションの設定"
+        End Get
+    End Property
+
+    Public Property Host() As plugin.IPluginHost Implements plugin.IPlugin.Host
+        Get
+            Return _host
+        End Get
+        Set(ByVal Value As plugin.IPluginHost)
+            _host = Value
+        End Set
+    End Property
+
+    Public ReadOnly Property Version() As String Implements plugin.IPlugin.Version
+        Get
+            Dim asm As System.Reflection.Assembly = _
+                System.Reflection.Assembly.GetExecutingAssembly()
+            Dim ver As System.Version = asm.GetName().Version
+            Return ver.ToString()
+        End Get
+    End Property
+
+    Public Property UserId() As String Implements plugin.IPlugin.UserId
+        Get
+            Return _UserId
+        End Get
+        Set(ByVal value As String)
+            _UserId = value
+        End Set
+    End Property
+
+    Public Property UserPassword() As String Implements plugin.IPlugin.UserPassword
+        Get
+            Return _UserPassword
+        End Get
+        Set(ByVal value As String)
+            _UserPassword = value
+        End Set
+    End Property
+
+    Public Property ConfigPassword() As String Implements plugin.IPlugin.ConfigPassword
+        Get
+            Return _ConfigPassword
+        End Get
+        Set(ByVal value As String)
+            _ConfigPassword = value
+        End Set
+    End Property
+
+    Public Property Tag() As Object Implements plugin.IPlugin.Tag
+        Get
+            Return _Tag
+        End Get
+        Set(ByVal value As Object)
+            _Tag = value
+        End Set
+    End Property
+
+    Public Property Refresh() As Boolean Implements plugin.IPlugin.Refresh
+        Get
+            Return _Refresh
+        End Get
+        Set(ByVal value As Boolean)
+            _Refresh = value
+        End Set
+    End Property
+
+    Public Property LockScreen() As Boolean Implements plugin.IPlugin.LockScreen
+        Get
+            Return _LockScreen
+        End Get
+        Set(ByVal value As Boolean)
+            _LockScreen = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' para holds user ID, password and config password (unused by the form). Shows OptionForm
+    ''' modally over the main window; the form itself writes the ini on OK.
+    ''' </summary>
+    Public Function Run(ByRef para As System.Collections.ArrayList) As Integer Implements plugin.IPlugin.Run
+        _mainForm = New OptionForm
+        _mainForm.ShowDialog(_host.MainForm)
+        _mainForm.Dispose()
+        Return 0
+    End Function
+
+    Public Function Act(ByVal type As Integer, ByRef para As System.Collections.ArrayList) As Integer Implements plugin.IPlugin.Act
+        Return 0
+    End Function
+
+    Public Function [End]() As Integer Implements plugin.IPlugin.End
+        Return 0
+    End Function
+
+    Public Event Notify As plugin.IPlugin.NotifyEventHandler Implements plugin.IPlugin.Notify
+
+End Class
