@@ -1126,28 +1126,34 @@ Public Module CommonModules
     ''' missing, unreadable or lacks config/license, the result is Free with an unknown RDBMS.
     ''' </summary>
     Private Sub InitialEdition()
-        G_EDITION = EditionEnum.Free
-        G_RDBMS = RDBMSenum.Unknown
+        ' Read into locals and set together at the end: Home's worker thread asks while the window
+        ' thread rereads, and must not see the reset values in between.
+        Dim edition As EditionEnum = EditionEnum.Free
+        Dim rdbms As RDBMSenum = RDBMSenum.Unknown
+        Try
+            Dim conf As XDocument = DecodeUsrFile(cConfigFileName(), m_ConfigPass)
+            If conf Is Nothing Then Exit Sub
+            If conf.Element("config") Is Nothing Then Exit Sub
 
-        Dim conf As XDocument = DecodeUsrFile(cConfigFileName(), m_ConfigPass)
-        If conf Is Nothing Then Exit Sub
-        If conf.Element("config") Is Nothing Then Exit Sub
+            Dim xeEdition As XElement
+            Dim xeLicense As XElement = conf.Element("config").Element("license")
+            If xeLicense Is Nothing Then Exit Sub
 
-        Dim xeEdition As XElement
-        Dim xeLicense As XElement = conf.Element("config").Element("license")
-        If xeLicense Is Nothing Then Exit Sub
+            xeEdition = xeLicense.Element("edition")
+            If xeEdition IsNot Nothing Then
+                ' The text is converted as a number; non-numeric text raises InvalidCastException,
+                ' which is not caught here.
+                edition = CType(xeEdition.Value, EditionEnum)
+            End If
 
-        xeEdition = xeLicense.Element("edition")
-        If xeEdition IsNot Nothing Then
-            ' The text is converted as a number; non-numeric text raises InvalidCastException,
-            ' which is not caught here.
-            G_EDITION = CType(xeEdition.Value, EditionEnum)
-        End If
-
-        Dim xeRdbms As XElement = xeLicense.Element("rdbms")
-        If xeRdbms IsNot Nothing Then
-            G_RDBMS = CType(xeRdbms.Value, RDBMSenum)
-        End If
+            Dim xeRdbms As XElement = xeLicense.Element("rdbms")
+            If xeRdbms IsNot Nothing Then
+                rdbms = CType(xeRdbms.Value, RDBMSenum)
+            End If
+        Finally
+            G_EDITION = edition
+            G_RDBMS = rdbms
+        End Try
     End Sub
 
     ''' <summary>

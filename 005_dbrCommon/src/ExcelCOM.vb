@@ -141,9 +141,8 @@ Public Class ExcelCOM
                 Dim NULLABLE As String = dtDesc.Rows(i1).Item("NULLABLE").ToString
                 xlCell = RangeData(8 + i1, 6)
                 With xlCell
-                    ' ○ is written only when NULLABLE is exactly "N"; any other value leaves the
-                    ' cell empty.
-                    .Value = IIf(NULLABLE = "N", "○", "")
+                    ' ○ marks a NOT NULL column: "N", or "NO" as PostgreSQL's IS_NULLABLE gives it.
+                    .Value = IIf(NULLABLE = "N" OrElse NULLABLE = "NO", "○", "")
                 End With
                 RCO(xlCell)
                 '7.主キー
@@ -425,7 +424,7 @@ Public Class ExcelCOM
         End If
 
         ' Requires exactly one general-info row. Its COUNT value is used as a row-count estimate.
-        If dtTable IsNot Nothing AndAlso dtTable.Rows.Count = 1 AndAlso dtDesc IsNot Nothing AndAlso dtTable.Rows.Count > 0 Then
+        If dtTable IsNot Nothing AndAlso dtTable.Rows.Count = 1 AndAlso dtDesc IsNot Nothing AndAlso dtDesc.Rows.Count > 0 Then
             ' Col holds the row-count estimate and Row holds the column count.
             Dim Col As Integer = CInt(dtTable.Rows(0).Item("COUNT").ToString)
             Dim Row As Integer = dtDesc.Rows.Count

@@ -124,6 +124,14 @@ Namespace C1.Win.C1FlexGrid
             MyBase.OnDataBindingComplete(e)
         End Sub
 
+        ''' <summary>
+        ''' The cells are drawn in the grid's font.
+        ''' </summary>
+        Protected Overrides Sub OnFontChanged(e As EventArgs)
+            MyBase.OnFontChanged(e)
+            DefaultCellStyle.Font = Font
+        End Sub
+
         Friend ReadOnly Property BoundTable As DataTable
             Get
                 If TypeOf DataSource Is DataView Then Return DirectCast(DataSource, DataView).Table

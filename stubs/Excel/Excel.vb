@@ -522,7 +522,8 @@ Namespace Excel
         End Property
 
         ''' <summary>
-        ''' Kept, not drawn: xlColorIndexAutomatic (-4105) is the only colour the program uses.
+        ''' Kept: xlColorIndexAutomatic (-4105) is the only colour the program uses, drawn black
+        ''' (written out, as other spreadsheet programs draw no line without a colour).
         ''' </summary>
         Public Property ColorIndex As Object = -4105
 
@@ -561,7 +562,7 @@ Namespace Excel
                             rg.Sheet.At(r, c).Borders.Remove(position)
                         Else
                             rg.Sheet.At(r, c).Borders(position) = New XElement(X + "Border", New XAttribute(X + "Position", position),
-                                New XAttribute(X + "LineStyle", "Continuous"), New XAttribute(X + "Weight", weight))
+                                New XAttribute(X + "LineStyle", "Continuous"), New XAttribute(X + "Weight", weight), New XAttribute(X + "Color", "#000000"))
                         End If
                     Next
                 Next

@@ -298,11 +298,13 @@ Public Class ExcelTests
                         d.Messages.Clear()
 
                         ' データ出力: one workbook, a sheet for each ticked object under its comment
-                        ' with the column comments as its first row.
-                        r.ListView1.Items(1).Checked = True
-                        r.ListView1.Items(2).Checked = True
+                        ' with the column comments as its first row; a PostgreSQL view has no column
+                        ' definitions here and is listed as not written.
+                        For i As Integer = 1 To 3
+                            r.ListView1.Items(i).Checked = True
+                        Next
                         r.tsb_Export.PerformClick()
-                        Assert.Equal({"Excel の出力処理が終了しました。"}, d.Messages)
+                        Assert.Equal({"以下のオブジェクトは出力されませんでした：" & vbCrLf & vbTab & "v_employee  (エラーが発生しました)"}, d.Messages)
                         d.Messages.Clear()
                         Dim book As New Book(Path.Combine(dir, "データ一覧.xls"))
                         Assert.Equal({"部署マスタ", "社員マスタ"}, book.Sheets.Keys)
@@ -313,7 +315,6 @@ Public Class ExcelTests
                         Assert.Equal({"Bottom", "Left", "Right", "Top"}, book.Borders("社員マスタ", 6, 7))
 
                         ' 定義書: one definition sheet for each; PostgreSQL views are listed as not written.
-                        r.ListView1.Items(3).Checked = True
                         r.tsb_Description.PerformClick()
                         Assert.Equal({"以下のオブジェクトは出力されませんでした：" & vbCrLf & "v_employee"}, d.Messages)
                         book = New Book(Path.Combine(dir, "構造書.xls"))

@@ -22,6 +22,9 @@ Public Class MaintenanceTests
             New XElement("uid", "scott"), New XElement("pwd", "tiger"),
             New XElement("connectionstring", "DRIVER={Oracle in OraClient11g_home1};DBQ=ORCL;UID=scott;PWD=tiger")))
         CommonModules.EncodeUsrFile(cnf, CommonModules.cConfigFileName(), SampleConf.ConfigPassword)
+        ' Home counts the rows of the menu's objects on a worker thread; the sample menu names the
+        ' PostgreSQL sample's tables, which this configuration has not: it keeps its root and folder.
+        c.EditUserFile(Sub(usr) usr.Element("user").Elements("menu").Where(Function(e) Not {"ROOT", "FOLDER"}.Contains(e.Element("type").Value)).Remove())
         Return c
     End Function
 
@@ -103,6 +106,9 @@ Public Class MaintenanceTests
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
     End Function
 
+    ''' <summary>
+    ''' Reads a file that the export wrote, in Shift_JIS, and removes it.
+    ''' </summary>
     Private Shared Function ShiftJisLines(ByVal file As String) As String()
         Dim lines As String() = IO.File.ReadAllLines(file, Encoding.GetEncoding("shift_jis"))
         IO.File.Delete(file)
