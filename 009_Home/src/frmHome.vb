@@ -1486,9 +1486,10 @@ Public Class frmHome
                         If kv.Key = "SEARCH" Then
                             ' From the search list the source item is stored, so paste acts on the
                             ' real item, and both icons are faded.
-                            m_ClipBoardItems.Add(FindSourceItem(li))
+                            Dim source As ListViewItem = FindSourceItem(li)
+                            m_ClipBoardItems.Add(source)
                             If bIsCut Then
-                                FindSourceItem(li).ImageIndex += m_UsuiOffset
+                                source.ImageIndex += m_UsuiOffset
                                 li.ImageIndex += m_UsuiOffset
                             End If
                         Else
