@@ -125,11 +125,17 @@ Namespace C1.Win.C1FlexGrid
         End Sub
 
         ''' <summary>
-        ''' The cells are drawn in the grid's font.
+        ''' The cells are drawn in the grid's font, and the rows are sized to it as the real grid sizes
+        ''' them: the font's height and DataGridView's own margin (22 px rows at its 13 px default font).
+        ''' Mono draws no text in a cell whose text is taller than its row.
         ''' </summary>
         Protected Overrides Sub OnFontChanged(e As EventArgs)
             MyBase.OnFontChanged(e)
             DefaultCellStyle.Font = Font
+            RowTemplate.Height = Font.Height + 9
+            For Each r As DataGridViewRow In MyBase.Rows
+                r.Height = RowTemplate.Height
+            Next
         End Sub
 
         Friend ReadOnly Property BoundTable As DataTable

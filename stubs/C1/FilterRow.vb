@@ -7,17 +7,17 @@ Public Class FilterRow
     Private ReadOnly m_Boxes As New Dictionary(Of DataGridViewColumn, TextBox)
     Private m_Visible As Boolean
     Private m_HeaderHeight As Integer
-    Private m_HeaderAlignment As DataGridViewContentAlignment
 
     Public Sub New(ByVal grid As C1FlexGrid)
         m_Grid = grid
         AddHandler m_Grid.ColumnWidthChanged, AddressOf Place
         AddHandler m_Grid.Scroll, AddressOf Place
         AddHandler m_Grid.DataBindingComplete, AddressOf Rebuild
+        AddHandler m_Grid.CellPainting, AddressOf PaintCaption
     End Sub
 
     ''' <summary>
-    ''' Shows the filter row in the lower half of a doubled column header, or takes it away.
+    ''' Shows the filter row in the lower part of a heightened column header, or takes it away.
     ''' </summary>
     Public Property Visible As Boolean
         Get
@@ -28,15 +28,12 @@ Public Class FilterRow
             m_Visible = value
             If value Then
                 m_HeaderHeight = m_Grid.ColumnHeadersHeight
-                m_HeaderAlignment = m_Grid.ColumnHeadersDefaultCellStyle.Alignment
-                m_Grid.ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.TopLeft
                 m_Grid.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
                 m_Grid.ColumnHeadersHeight = m_HeaderHeight * 2
                 Rebuild(Nothing, Nothing)
             Else
                 RemoveBoxes()
                 m_Grid.ColumnHeadersHeight = m_HeaderHeight
-                m_Grid.ColumnHeadersDefaultCellStyle.Alignment = m_HeaderAlignment
             End If
         End Set
     End Property
@@ -67,6 +64,7 @@ Public Class FilterRow
             AddHandler box.TextChanged, Sub() ApplyFilter()
             m_Boxes.Add(c, box)
             m_Grid.Controls.Add(box)
+            m_Grid.ColumnHeadersHeight = m_HeaderHeight + box.Height
         Next
         Place(Nothing, Nothing)
         ApplyFilter()
@@ -78,6 +76,18 @@ Public Class FilterRow
             pair.Value.Visible = r.Width > 0 AndAlso pair.Key.Visible
             pair.Value.SetBounds(r.X, m_HeaderHeight, r.Width, m_HeaderHeight)
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Draws a caption in the upper part of its header, above the boxes (Mono centres it in the whole
+    ''' header, whatever its alignment).
+    ''' </summary>
+    Private Sub PaintCaption(ByVal sender As Object, ByVal e As DataGridViewCellPaintingEventArgs)
+        If Not m_Visible OrElse e.RowIndex <> -1 OrElse e.ColumnIndex < 0 Then Return
+        e.PaintBackground(e.ClipBounds, False)
+        TextRenderer.DrawText(e.Graphics, CStr(e.FormattedValue), e.CellStyle.Font, New Rectangle(e.CellBounds.X, e.CellBounds.Y, e.CellBounds.Width, m_HeaderHeight),
+                              e.CellStyle.ForeColor, TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
+        e.Handled = True
     End Sub
 
     ''' <summary>

@@ -72,6 +72,41 @@ Public Class DataViewTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The values of the grid's cells that are not drawn: a drawn cell shows more than one colour.
+    ''' </summary>
+    Private Shared Function Undrawn(ByVal grid As DataGridView) As String()
+        Dim missing As New List(Of String)
+        Using bmp As New Bitmap(grid.Width, grid.Height)
+            grid.DrawToBitmap(bmp, New Rectangle(Point.Empty, grid.Size))
+            For Each row As DataGridViewRow In grid.Rows
+                For Each cell As DataGridViewCell In row.Cells
+                    Dim r As Rectangle = grid.GetCellDisplayRectangle(cell.ColumnIndex, row.Index, False)
+                    r.Inflate(-2, -2)
+                    If r.Height > 0 AndAlso r.Width > 0 AndAlso cell.FormattedValue.ToString() <> "" AndAlso
+                        (From x In Enumerable.Range(r.X, r.Width) From y In Enumerable.Range(r.Y, r.Height) Select bmp.GetPixel(x, y)).Distinct().Count() < 2 Then
+                        missing.Add(cell.FormattedValue.ToString())
+                    End If
+                Next
+            Next
+        End Using
+        Return missing.ToArray()
+    End Function
+
+    <Fact>
+    Public Sub EveryCellIsDrawnAtTheDefaultFont()
+        Using conf As New SampleConf()
+            Dim main As DBR.frmDBR = Ui.LogIn()
+            Try
+                Dim grid As C1.Win.C1FlexGrid.C1FlexGrid = OpenFromHome(main, {0}, "社員").C1FlexGrid1
+                Assert.Equal(12, grid.Font.Size)
+                Assert.Empty(Undrawn(grid))
+            Finally
+                Ui.Close(main)
+            End Try
+        End Using
+    End Sub
+
     <Fact>
     Public Sub FreeEditionTableOverTheLimitShowsTheNotice()
         Using conf As New SampleConf()
@@ -136,6 +171,7 @@ Public Class DataViewTests
                 Assert.True(view.C1FlexGrid2.Visible)
                 Assert.Equal(7, view.C1FlexGrid2.Rows.Count - 1)
                 Assert.Equal("氏名", view.C1FlexGrid2.Rows(2).Caption)
+                Assert.Empty(Undrawn(view.C1FlexGrid2))
                 Assert.False(view.tsb_Sort.Enabled)
                 view.ToolStripButton2.PerformClick()
                 Assert.True(grid.Visible)
@@ -152,6 +188,7 @@ Public Class DataViewTests
                 CommonModules.CallPlugin(main, "DataView", "Act", 2)
                 Assert.Equal(15, grid.Font.Size)
                 Assert.True(grid.Font.Bold)
+                Assert.Empty(Undrawn(grid))
             Finally
                 Ui.Close(main)
             End Try
