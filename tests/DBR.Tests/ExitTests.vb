@@ -77,6 +77,7 @@ Public Class ExitTests
             Dim window As XElement = conf.UserFile().Element("user").Element("window")
             Assert.Equal("1", window.Element("frmHome_Listview_view").Value)
             Assert.Equal(6, conf.UserFile().Element("user").Elements("menu").Count)
+            Ui.WaitForCounts(home)
         End Using
     End Sub
 End Class

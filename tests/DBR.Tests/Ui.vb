@@ -128,13 +128,29 @@ Friend Module Ui
     End Function
 
     ''' <summary>
-    ''' Disposes of the main window once Home's worker, which reads the row counts through OdbcInfo
-    ''' with this test's configuration, has ended.
+    ''' Waits until Home's worker, which reads the row counts through OdbcInfo with this test's
+    ''' configuration, has ended, and so has the count that a worker cancelled by a refresh still
+    ''' makes (holding wthI). Left running, it reads a deleted configuration, takes the RDBMS for
+    ''' unknown and shows its message from the worker thread.
+    ''' </summary>
+    Friend Sub WaitForCounts(ByVal home As Home.frmHome)
+        Dim field = Function(name As String) GetType(Home.frmHome).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(home)
+        Dim worker = CType(field("wt"), ComponentModel.BackgroundWorker)
+        WaitFor(Function() worker Is Nothing OrElse Not worker.IsBusy)
+        Dim counting As Object = field("wthI")
+        WaitFor(Function()
+                    If Not Threading.Monitor.TryEnter(counting) Then Return False
+                    Threading.Monitor.Exit(counting)
+                    Return True
+                End Function)
+    End Sub
+
+    ''' <summary>
+    ''' Disposes of the main window once Home's counts have ended.
     ''' </summary>
     Friend Sub Close(ByVal main As DBR.frmDBR)
         For Each home As Home.frmHome In main.MdiChildren.OfType(Of Home.frmHome)
-            Dim worker = CType(GetType(Home.frmHome).GetField("wt", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(home), ComponentModel.BackgroundWorker)
-            WaitFor(Function() worker Is Nothing OrElse Not worker.IsBusy)
+            WaitForCounts(home)
         Next
         main.Dispose()
     End Sub
