@@ -64,8 +64,8 @@ Public Class FilterRow
             AddHandler box.TextChanged, Sub() ApplyFilter()
             m_Boxes.Add(c, box)
             m_Grid.Controls.Add(box)
-            m_Grid.ColumnHeadersHeight = m_HeaderHeight + box.Height
         Next
+        If m_Boxes.Count > 0 Then m_Grid.ColumnHeadersHeight = m_HeaderHeight + m_Boxes.Values.First().Height
         Place(Nothing, Nothing)
         ApplyFilter()
     End Sub
