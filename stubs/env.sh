@@ -6,6 +6,9 @@ export MONO_IOMAP=all
 export ODBCSYSINI="$(dirname "$STUBS")/app"
 export MONO_REGISTRY_PATH="$STUBS/registry"
 export DISPLAY="${DISPLAY:-:99}"
+# Mono's file dialogs open in the desktop folder (or the last one used) and refuse to save while it
+# is missing, as ~/Desktop is on a new machine: then the home folder stands for it.
+[ -d "$HOME/Desktop" ] || export XDG_DESKTOP_DIR="${XDG_DESKTOP_DIR:-$HOME}"
 # An X server for the windows: Xvfb on $DISPLAY unless one answers there already.
 if ! xdpyinfo -display "$DISPLAY" >/dev/null 2>&1; then
     # It keeps running after this shell: it must not hold on to the shell's other open files.
