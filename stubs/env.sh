@@ -6,6 +6,8 @@ export MONO_IOMAP=all
 export ODBCSYSINI="$(dirname "$STUBS")/app"
 export MONO_REGISTRY_PATH="$STUBS/registry"
 export DISPLAY="${DISPLAY:-:99}"
+# Mono's finalizer thread must not end cairo's X surfaces beside the UI thread (stubs/native/cairofix.c).
+export LD_PRELOAD="$(dirname "$STUBS")/app/libcairofix.so${LD_PRELOAD:+:$LD_PRELOAD}"
 # Mono's file dialogs open in the desktop folder (or the last one used) and refuse to save while it
 # is missing, as ~/Desktop is on a new machine: then the home folder stands for it.
 [ -d "$HOME/Desktop" ] || export XDG_DESKTOP_DIR="${XDG_DESKTOP_DIR:-$HOME}"

@@ -488,21 +488,21 @@ Public Module CommonModules
     ''' fits, the full string is returned.
     ''' </summary>
     Private Function ChopString(ByVal str As String, ByVal Len As Integer) As String
-        Dim g As Graphics
-        g = ToolWindow.CreateGraphics
+        Using g As Graphics = ToolWindow.CreateGraphics
 
-        If g.MeasureString(str, ToolWindow.Font).Width < Len Then
-            Return str
-        End If
-
-        Dim work As String
-        For i As Integer = str.Length - 1 To 1 Step -1
-            work = str.Substring(0, i) & "..."
-            If g.MeasureString(work, ToolWindow.Font).Width < Len Then
-                Return work
+            If g.MeasureString(str, ToolWindow.Font).Width < Len Then
+                Return str
             End If
-        Next
-        Return str
+
+            Dim work As String
+            For i As Integer = str.Length - 1 To 1 Step -1
+                work = str.Substring(0, i) & "..."
+                If g.MeasureString(work, ToolWindow.Font).Width < Len Then
+                    Return work
+                End If
+            Next
+            Return str
+        End Using
 
     End Function
 

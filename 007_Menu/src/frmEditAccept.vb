@@ -588,7 +588,9 @@ Public Class frmEditAccept
             Return Rectangle.Empty
         End If
 
-        sz = n.TreeView.CreateGraphics.MeasureString(n.Text, n.TreeView.Font)
+        Using g As Graphics = n.TreeView.CreateGraphics
+            sz = g.MeasureString(n.Text, n.TreeView.Font)
+        End Using
         wmargin = 2
         wni = n.TreeView.ImageList.ImageSize.Width
         wcb = n.TreeView.StateImageList.ImageSize.Width
