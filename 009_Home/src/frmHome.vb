@@ -184,16 +184,19 @@ Public Class frmHome
             para.Add(m_objs(i).o.object)
             para.Add(1)
             para.Add(0)
-            ' Same lock as wtProgressChanged, so the UI thread never reads wthI.DataTable while
-            ' Run is filling it.
+            ' Same lock as wtProgressChanged. The report carries the table that this Run filled:
+            ' the next Run, or a cancelled worker's, replaces wthI.DataTable before the UI thread
+            ' may get to it.
+            Dim dt As DataTable
             SyncLock (wthI)
                 ret = p.Run(para)
+                dt = wthI.DataTable
             End SyncLock
             If ret = 0 Then
                 ' Percent of objects done before this one: i = 3 of 8 gives Int(37.5) = 37.
                 ' Reported only when Run returns 0.
                 CType(sender, System.ComponentModel.BackgroundWorker).ReportProgress( _
-                Int(i * 100 / (m_objs.Count)))
+                Int(i * 100 / (m_objs.Count)), dt)
             End If
 
             System.Threading.Thread.Sleep(10)
@@ -211,8 +214,9 @@ Public Class frmHome
             ' Runs on the UI thread. Only row 0 is read. Its column 0 is matched to each item's
             ' object name, column 5 fills the count, and columns 3 and 4 fill the registered and
             ' updated dates, with "-" for DBNull.
-            If wthI.DataTable.Rows.Count > 0 Then
-                Dim dr As DataRow = wthI.DataTable.Rows(0)
+            Dim dt As DataTable = e.UserState
+            If dt.Rows.Count > 0 Then
+                Dim dr As DataRow = dt.Rows(0)
                 For Each lv As ListView In m_Lvs.Values
                     For Each i As ListViewItem In lv.Items
                         If i.Tag.o.object = dr(0).ToString Then

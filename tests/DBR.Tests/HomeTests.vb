@@ -111,6 +111,8 @@ Public Class HomeTests
 
                 Dim lv As ListView = Open(home, "管理者\サンプル")
                 Assert.Equal({"社員", "部署", "社員一覧"}, Names(lv))
+                ' The counts come in while the UI thread is busy: each report still fills its own object.
+                Threading.Thread.Sleep(1500)
                 Assert.True(Ui.WaitFor(Function() lv.Items.Cast(Of ListViewItem).All(Function(i) i.SubItems(3).Text <> "-")))
                 Assert.Equal({"5", "4", "5"}, lv.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(3).Text).ToArray())
                 Assert.Equal({"テーブル", "テーブル", "クエリ"}, lv.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text).ToArray())
