@@ -208,7 +208,7 @@ Public Class DataViewTests
                 Assert.False(view.tsb_Group.Checked)
 
                 ' The grouping itself, as the button runs it in the Basic and Advance editions.
-                Dim group = Sub(key As String, type As String)
+                Dim group = Function(key As String, type As String) As List(Of String)
                                 view.tsb_Group.Checked = Not view.tsb_Group.Checked
                                 Using d As New Dialogs(Sub(f)
                                                            Dim g As DataView.frmGroup = TryCast(f, DataView.frmGroup)
@@ -218,8 +218,9 @@ Public Class DataViewTests
                                                            g.btnOK.PerformClick()
                                                        End Sub)
                                     GetType(DataView.frmDataView).GetMethod("Group", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(view, {view.tsb_Group})
+                                    Return d.Messages
                                 End Using
-                            End Sub
+                            End Function
                 group("dept_id", "合計")
                 Dim grid As C1.Win.C1FlexGrid.C1FlexGrid = view.C1FlexGrid1
                 Assert.Equal({"部署ID", "月給（円）(合計)"}, grid.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))
@@ -235,10 +236,7 @@ Public Class DataViewTests
                 group("", "")
 
                 ' A numeric key column is a key, not a column to total.
-                Using d As New Dialogs()
-                    group("salary", "合計")
-                    Assert.Equal({"集計できる数値タイプのフィールドがありません"}, d.Messages)
-                End Using
+                Assert.Equal({"集計できる数値タイプのフィールドがありません"}, group("salary", "合計"))
             Finally
                 Ui.Close(main)
             End Try
