@@ -840,16 +840,32 @@ Public Module CommonModules
 
     Public Sub LoadToolStripFloatingToolbarPosition(ByVal UserFile As XDocument, ByVal Panel As ToolStripPanel, ByVal WindowName As String)
         'フローティングツールバーの配置をロード
+        ' Mono rows the strips by their widths when the panel is laid out, and moving or resizing a
+        ' strip inside that layout loses its place: the strips get their widths first, then one layout.
+        Panel.SuspendLayout()
         For cnt As Integer = 0 To 1
             For Each ts As ToolStrip In Panel.Controls
-                If ts.Name.StartsWith("tsf_") Then
-                    ' The key is WindowName_StripName, and only strips named tsf_ are stored. A
-                    ' missing or malformed entry places the strip at (0,0).
+                ' The key is WindowName_StripName, and only strips named tsf_ are stored. A
+                ' malformed entry places the strip at (0,0); a strip without one keeps its row.
+                If ts.Name.StartsWith("tsf_") AndAlso UserFile?.Element("user")?.Element("window")?.Element(WindowName & "_" & ts.Name) IsNot Nothing Then
                     Dim pt As Point = GetLocationFromUsr(UserFile, WindowName & "_" & ts.Name)
                     ts.Location = pt
                 End If
+                ' Mono lays out a search box at its text's width (none while empty) but not below
+                ' its box's minimum; without AutoSize the item gives its designed size.
+                ts.SuspendLayout()
+                For Each tb As ToolStripTextBox In ts.Items.OfType(Of ToolStripTextBox)
+                    tb.AutoSize = False
+                    tb.TextBox.MinimumSize = tb.Size
+                Next
+                ts.Size = ts.PreferredSize
+                ts.ResumeLayout()
             Next
         Next
+        ' Mono sizes an AutoSize panel by flowing its strips at the full width, but places them in the
+        ' rows made at its first, narrower layout: sized by itself, the panel shows every row.
+        Panel.AutoSize = False
+        Panel.ResumeLayout()
     End Sub
 
     Public Sub SaveToolStripFloatingToolbarPosition(ByVal UserFile As XDocument, ByVal Panel As ToolStripPanel, ByVal WindowName As String)

@@ -439,8 +439,6 @@ Partial Class frmHome
         Me.ToolSt_Txt_Search.Margin = New System.Windows.Forms.Padding(5, 0, 1, 0)
         Me.ToolSt_Txt_Search.Name = "ToolSt_Txt_Search"
         Me.ToolSt_Txt_Search.Size = New System.Drawing.Size(200, 25)
-        ' Mono lays out a ToolStripTextBox at its text's width (none while empty) but not below its box's minimum.
-        Me.ToolSt_Txt_Search.TextBox.MinimumSize = Me.ToolSt_Txt_Search.Size
         '
         'Toolst_btn_Search
         '

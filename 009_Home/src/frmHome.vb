@@ -410,9 +410,6 @@ Public Class frmHome
 
         'ウィンドウ最後に戻る
         CommonModules.LoadToolStripFloatingToolbarPosition(m_usr, ToolStripContainer1.TopToolStripPanel, Name)
-        ' Mono sizes an AutoSize panel by flowing its strips at the full width, but places them in the
-        ' rows made at its first, narrower layout: sized by itself, the panel shows every row.
-        ToolStripContainer1.TopToolStripPanel.AutoSize = False
 
         'ToolStripのカラーをUserFileから読み込む
         SetConfigColor()

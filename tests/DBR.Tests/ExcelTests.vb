@@ -265,6 +265,7 @@ Public Class ExcelTests
                                         Assert.True(Ui.WaitFor(Function() r.Enabled))
                                     End Sub
                         Dim all As String() = {"bigdata", "department", "employee", "v_employee"}
+                        Ui.AssertToolbars(r.ToolStripContainer1, r.tsx_Search)
                         Assert.Equal(all, names())
                         Assert.Equal({"v_employee", "クエリ", "", "", "", "社員一覧ビュー（部署名付き）"}, r.ListView1.Items(3).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(i) i.Text))
 

@@ -103,9 +103,7 @@ Public Class HomeTests
             Dim main As DBR.frmDBR = Ui.LogIn()
             Try
                 Dim home As Home.frmHome = HomeOf(main)
-                ' The search box keeps its designed width, and every toolbar row stands above the lists.
-                Assert.Equal(200, home.ToolSt_Txt_Search.Width)
-                Assert.All(home.ToolStripContainer1.TopToolStripPanel.Controls.Cast(Of Control), Sub(t) Assert.InRange(t.Bottom, 1, home.ToolStripContainer1.ContentPanel.Top))
+                Ui.AssertToolbars(home.ToolStripContainer1, home.ToolSt_Txt_Search)
                 Assert.Equal({"管理者", "管理者\サンプル"}, AllNodes(home.TreeView1.Nodes).Select(Function(n) n.FullPath).ToArray())
                 Assert.Equal({"サンプル", "大量データ"}, Names(List(home)))
 

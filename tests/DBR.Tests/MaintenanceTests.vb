@@ -120,6 +120,7 @@ Public Class MaintenanceTests
         Using conf As SampleConf = OracleConf()
             Dim hosted As Control() = Nothing, bulk, chosen, listEnabled, listDisabled As Boolean, items As Integer = -1
             Dim messages = RunMaintenance(conf, Sub(m)
+                                                    Ui.AssertToolbars(m.ToolStripContainer1, m.tsx_Search)
                                                     hosted = m.ts_Exec.Items.OfType(Of ToolStripControlHost).Select(Function(h) h.Control).ToArray()
                                                     bulk = m.rb_Multi.Checked
                                                     listDisabled = Not (m.ListView1.Enabled Or m.tsf_Filter.Enabled Or m.tsf_Search.Enabled Or m.tsf_Select.Enabled)

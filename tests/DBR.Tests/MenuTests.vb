@@ -145,6 +145,7 @@ Public Class MenuTests
             Dim tree As String() = Nothing, all As String() = Nothing, other As String() = Nothing
             Dim views As View() = Nothing, queries As String() = Nothing, found As String() = Nothing
             Dim messages = InEditor(Sub(m, d)
+                                        Ui.AssertToolbars(m.ToolStripContainer1, m.ToolSt_Txt_Search)
                                         Dim root As TreeNode = m.TreeView1.Nodes(0)
                                         tree = {root.Text}.Concat(root.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text)).ToArray()
                                         all = Names(m.ListView1)
@@ -186,6 +187,7 @@ Public Class MenuTests
                                         Drive(Of Menu.frmAddRemove)(
                                             AddressOf m.ToolSt_Btn_AddOrRemove.PerformClick,
                                             Sub(a)
+                                                Ui.AssertToolbars(a.ToolStripContainer1, a.tsx_Search)
                                                 marks = a.ListView1.Items.Cast(Of ListViewItem).ToDictionary(Function(i) i.Text, Function(i) i.StateImageIndex)
                                                 state = a.ListView1.Items("dev.sql").SubItems(2).Text
                                                 Dim boxes As CheckBox() = a.tsf_Filter.Items.OfType(Of ToolStripControlHost).Select(Function(h) CType(h.Control, CheckBox)).ToArray()
@@ -238,6 +240,7 @@ Public Class MenuTests
                                         Drive(Of Menu.frmEditAccept)(
                                             AddressOf m.ToolSt_Btn_EditAndAccept.PerformClick,
                                             Sub(e)
+                                                Ui.AssertToolbars(e.ToolStripContainer1, e.tsx_Search)
                                                 Dim edit = Sub(fp As Menu.frmProperty)
                                                                If fp.txt_Name.Enabled Then
                                                                    one = {fp.Text, fp.txt_Name.Text, fp.txt_Info.Text}

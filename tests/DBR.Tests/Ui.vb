@@ -156,6 +156,18 @@ Friend Module Ui
     End Sub
 
     ''' <summary>
+    ''' Every strip of a window's top tool strip panel shows inside it, none on another, and its
+    ''' search box is at its designed width (Mono shrank an empty one to nothing).
+    ''' </summary>
+    Friend Sub AssertToolbars(ByVal container As ToolStripContainer, ByVal search As ToolStripTextBox)
+        Dim panel As ToolStripPanel = container.TopToolStripPanel
+        Dim strips As Rectangle() = panel.Controls.Cast(Of Control).Select(Function(c) c.Bounds).ToArray()
+        Dim shown = String.Join(" ", strips) & " in " & panel.Size.ToString()
+        Assert.True(strips.All(Function(b) panel.ClientRectangle.Contains(b) AndAlso strips.Count(Function(o) o.IntersectsWith(b)) = 1), shown)
+        Assert.InRange(search.Bounds.Width, 150, 200)
+    End Sub
+
+    ''' <summary>
     ''' Raises a control's event as Windows would, through its protected On... method.
     ''' </summary>
     Friend Sub Raise(ByVal target As Control, ByVal method As String, ByVal e As EventArgs)
