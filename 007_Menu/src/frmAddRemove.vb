@@ -158,6 +158,8 @@ Public Class frmAddRemove
         ListView1.LargeImageList = tl_ImageList
 
         ListView1.CheckBoxes = False
+        ' Mono draws no state image without CheckBoxes: ListView1_DrawSubItem draws the marks.
+        ListView1.OwnerDraw = True
         ' Click and Space cycle StateImageIndex modulo this list's image count. The list chosen
         ' here therefore decides whether the partial state 2 can be reached by clicking.
         ' SelectedNode must not be Nothing.
@@ -519,12 +521,36 @@ Public Class frmAddRemove
         Dim lv As ListView = CType(sender, ListView)
         Dim cp As Point = lv.PointToClient(Cursor.Position)
         Dim info As ListViewHitTestInfo = lv.HitTest(cp)
+        ' Mono leaves the keys with the progress window that the list was loaded under, and a click
+        ' does not take them back: Space steps the clicked object only once the list has them.
+        lv.Focus()
 
-        If info.Location = ListViewHitTestLocations.StateImage Then
+        ' The mark is where ListView1_DrawSubItem draws it (Mono's HitTest knows no state image
+        ' without CheckBoxes).
+        If info.Item IsNot Nothing AndAlso cp.X < info.Item.Bounds.X + lv.StateImageList.ImageSize.Width Then
             info.Item.StateImageIndex = (info.Item.StateImageIndex + 1) Mod lv.StateImageList.Images.Count
             ' Mirrors the new state so it survives the next rebuild of ListView1.
             Me.ListViewX.Items(info.Item.Text).StateImageIndex = info.Item.StateImageIndex
         End If
+    End Sub
+
+    Private Sub ListView1_DrawColumnHeader(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawListViewColumnHeaderEventArgs) Handles ListView1.DrawColumnHeader
+        e.DrawDefault = True
+    End Sub
+
+    ''' <summary>
+    ''' Draws the first column as the list does with state images: the mark (StateImageIndex of
+    ''' StateImageList), the type icon, then the name. The other columns are drawn as usual.
+    ''' </summary>
+    Private Sub ListView1_DrawSubItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawListViewSubItemEventArgs) Handles ListView1.DrawSubItem
+        e.DrawDefault = e.ColumnIndex > 0
+        If e.DrawDefault Then Exit Sub
+        Dim w As Integer = ListView1.StateImageList.ImageSize.Width
+        e.Graphics.FillRectangle(If(e.Item.Selected, SystemBrushes.Highlight, SystemBrushes.Window), e.Bounds)
+        ListView1.StateImageList.Draw(e.Graphics, e.Bounds.X, e.Bounds.Y, e.Item.StateImageIndex)
+        ListView1.SmallImageList.Draw(e.Graphics, e.Bounds.X + w, e.Bounds.Y, e.Item.ImageIndex)
+        TextRenderer.DrawText(e.Graphics, e.Item.Text, ListView1.Font, New Rectangle(e.Bounds.X + w * 2 + 2, e.Bounds.Y, e.Bounds.Width - w * 2 - 2, e.Bounds.Height),
+                              If(e.Item.Selected, SystemColors.HighlightText, ListView1.ForeColor), TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
     End Sub
 
 End Class

@@ -199,7 +199,8 @@ Public Class MenuTests
                                                 boxes(1).Checked = False
 
                                                 ' The script is added and bigdata removed for all; employee goes
-                                                ' from 一部 (partly registered) through 未登録 to 登録済 with Space.
+                                                ' from 一部 (partly registered) through 未登録 (a click on its mark,
+                                                ' which gives the list the keys) to 登録済 (Space).
                                                 a.tsb_FilterScript.PerformClick()
                                                 a.tsb_SelectAll.PerformClick()
                                                 a.tsb_FilterScript.PerformClick()
@@ -207,8 +208,12 @@ Public Class MenuTests
                                                 a.tsb_Search.PerformClick()
                                                 a.tsb_DeselectAll.PerformClick()
                                                 a.tsb_Search.PerformClick()
+                                                Dim mark As Rectangle = a.ListView1.Items("employee").Bounds
+                                                Cursor.Position = a.ListView1.PointToScreen(New Point(mark.X + 8, mark.Y + mark.Height \ 2))
+                                                Ui.Raise(a.ListView1, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, mark.X + 8, mark.Y + mark.Height \ 2, 0))
+                                                Assert.Equal(0, a.ListView1.Items("employee").StateImageIndex)
+                                                Assert.True(a.ListView1.Focused)
                                                 a.ListView1.FocusedItem = a.ListView1.Items("employee")
-                                                Ui.Raise(a.ListView1, "OnKeyDown", New KeyEventArgs(Keys.Space))
                                                 Ui.Raise(a.ListView1, "OnKeyDown", New KeyEventArgs(Keys.Space))
                                                 d.Answers.Enqueue(DialogResult.Yes)
                                                 a.tsb_Execute.PerformClick()
