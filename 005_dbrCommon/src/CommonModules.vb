@@ -843,23 +843,26 @@ Public Module CommonModules
         ' Mono rows the strips by their widths when the panel is laid out, and moving or resizing a
         ' strip inside that layout loses its place: the strips get their widths first, then one layout.
         Panel.SuspendLayout()
+        For Each ts As ToolStrip In Panel.Controls
+            ' Mono lays out a search box at its text's width (none while empty) but not below
+            ' its box's minimum; without AutoSize the item gives its designed size.
+            ts.SuspendLayout()
+            For Each tb As ToolStripTextBox In ts.Items.OfType(Of ToolStripTextBox)
+                tb.AutoSize = False
+                tb.TextBox.MinimumSize = tb.Size
+            Next
+            ts.Size = ts.PreferredSize
+            ts.ResumeLayout()
+        Next
         For cnt As Integer = 0 To 1
             For Each ts As ToolStrip In Panel.Controls
                 ' The key is WindowName_StripName, and only strips named tsf_ are stored. A
                 ' malformed entry places the strip at (0,0); a strip without one keeps its row.
-                If ts.Name.StartsWith("tsf_") AndAlso UserFile?.Element("user")?.Element("window")?.Element(WindowName & "_" & ts.Name) IsNot Nothing Then
-                    Dim pt As Point = GetLocationFromUsr(UserFile, WindowName & "_" & ts.Name)
+                Dim key As String = WindowName & "_" & ts.Name
+                If ts.Name.StartsWith("tsf_") AndAlso UserFile?.Element("user")?.Element("window")?.Element(key) IsNot Nothing Then
+                    Dim pt As Point = GetLocationFromUsr(UserFile, key)
                     ts.Location = pt
                 End If
-                ' Mono lays out a search box at its text's width (none while empty) but not below
-                ' its box's minimum; without AutoSize the item gives its designed size.
-                ts.SuspendLayout()
-                For Each tb As ToolStripTextBox In ts.Items.OfType(Of ToolStripTextBox)
-                    tb.AutoSize = False
-                    tb.TextBox.MinimumSize = tb.Size
-                Next
-                ts.Size = ts.PreferredSize
-                ts.ResumeLayout()
             Next
         Next
         ' Mono sizes an AutoSize panel by flowing its strips at the full width, but places them in the
