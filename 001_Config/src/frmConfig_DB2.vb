@@ -379,7 +379,8 @@ Public Class frmConfig_DB2
         AddHandler Worker.DoWork, AddressOf ocStart
         AddHandler Worker.RunWorkerCompleted, AddressOf ocEnd
 
-        Worker.RunWorkerAsync()
+        ' The connection string is built here, on the UI thread that owns the fields.
+        Worker.RunWorkerAsync(Me.CreateConnectionString)
 
         ' RunWorkerCompleted is posted back to this UI thread, so the loop has to pump messages
         ' with DoEvents. Without that, ocEnd would never run and IsBusy would never clear.
@@ -403,7 +404,7 @@ Public Class frmConfig_DB2
         Try
 
             ' ODBC接続
-            Me._con.ConnectionString = Me.CreateConnectionString
+            Me._con.ConnectionString = CStr(e.Argument)
             Me._con.Open()
             Me._con.Close()
 

@@ -252,8 +252,6 @@ Public Class frmConfig_Postgres
 
                     frmw.Show()
                     frmw.Txt_Wait.Refresh()
-                    frmw.Close()
-                    frmw.Dispose()
 
                     ' The failure text is set first, so a False result from ConnectODBC leaves it
                     ' showing.
@@ -262,6 +260,8 @@ Public Class frmConfig_Postgres
                     If ConnectODBC() Then
                         Me.Lbl_Result.Text = "正常に接続出来ました。"
                     End If
+                    frmw.Close()
+                    frmw.Dispose()
 
                 End If
 
@@ -470,6 +470,7 @@ Public Class frmConfig_Postgres
             _con.ConnectionString = m_ConnectionString
 
             _con.Open()
+            _con.Close()
             ConnectODBC = True
         Catch ex As Exception
             ConnectODBC = False
@@ -506,8 +507,8 @@ Public Class frmConfig_Postgres
     ''' <remarks></remarks>
     Private Function ExecuteSQL(ByVal Sql As String) As DataTable
         Dim dt As New DataTable
-        ' Uses the connection opened by ConnectODBC. Call this only after ConnectODBC has returned
-        ' True.
+        ' Uses the connection set up by ConnectODBC (Fill opens and closes it). Call this only after
+        ' ConnectODBC has returned True.
         Dim cmd As New OdbcCommand(Sql, _con)
         Dim da As New OdbcDataAdapter(cmd)
         da.Fill(dt)

@@ -247,14 +247,14 @@ Partial Public Class frmDataView
 			'エクセルなら以下の処理を行う
 			If ExportevWindow.optExcel.Checked Then
 				m_ExcelVer = GetExcelVersion()
-				' Records leaves out the header row. Up to 65535 data rows always get the old
-				' format (1). Exactly 65536 rows get it only when Excel is version 11 or lower.
-				' More rows need format 2, and anything over 1048576 is refused.
+				' Records leaves out the header row. Up to 65535 data rows get the old format (1):
+				' with the header row they fill its 65536 rows. More rows need format 2, which
+				' Excel 11 or lower can't save, and anything over 1048576 is refused.
 				If Records <= 65535 Then			'65536(ヘッダー除く) = 65537(ヘッダーを含む)のとき
 					ExcelFormat = 1					'1-以前の形式、2-シート
 				ElseIf Records = 65536 Then
 					If m_ExcelVer <= 11 Then		'Excel2000~2003以前なら
-						ExcelFormat = 1				'1-以前の形式、2-シート
+						ExcelFormat = 2				'1-以前の形式、2-シート
 					Else
 						ExcelFormat = 2
 					End If
@@ -381,11 +381,11 @@ Partial Public Class frmDataView
 
 		'テンポラリファイルを複写
 		Try
-            ' A failed copy is reported. The temporary file is still removed, and a failure to
-            ' delete it is ignored.
+            ' A failed copy ends the export with its message. The temporary file is still removed,
+            ' and a failure to delete it is ignored.
             File.Copy(TempName, FileName, True)
         Catch ex As Exception
-            ErrMsg("ファイルの作成に失敗しました")
+            Throw New Exception("ファイルの作成に失敗しました", ex)
         Finally
 			Try
 				File.Delete(TempName)
@@ -425,12 +425,11 @@ Partial Public Class frmDataView
 		Try
 			exap = CreateObject("Excel.Application")
 		Catch ex As Exception
-			ErrMsg("Excel が起動できません")
 			If Not exap Is Nothing Then
 				exap.Quit()
 				RCO(exap)
 			End If
-			Return
+			Throw New Exception("Excel が起動できません", ex)
 		End Try
 		Try
 			books = exap.Workbooks
@@ -453,10 +452,9 @@ Partial Public Class frmDataView
 			'ターゲットブックに書き込む。
 			bookt.SaveAs(FileName, CType(bookt.FileFormat, Integer))
 		Catch ex As Exception
-			ErrMsg("Excel の実行中にエラーが発生しました")
-			Return
+			Throw New Exception("Excel の実行中にエラーが発生しました", ex)
 		Finally
-			' The Finally block also runs after the Return in Catch. The temporary file is deleted
+			' The Finally block also runs after the Throw in Catch. The temporary file is deleted
 			' and every COM object is passed to RCO on both paths.
 			File.Delete(TempName)
 			If Not bookt Is Nothing Then
@@ -513,11 +511,11 @@ Partial Public Class frmDataView
 			.Visible = False	' 非表示にする方法はあるが一応
 			.DisplayAlerts = False
 		End With
-		books = excel.Workbooks
-		book = books.Add(fn)
-		sheets = book.Sheets
-		sheet = sheets.Item(1)
 		Try
+			books = excel.Workbooks
+			book = books.Add(fn)
+			sheets = book.Sheets
+			sheet = sheets.Item(1)
 			cells = sheet.Cells
 			'1行目に挿入
 			cell = cells(1, 1)
@@ -613,7 +611,7 @@ Partial Public Class frmDataView
 			'内容を書く
 			str.WriteLine(System.IO.File.ReadAllText(TempFile, System.Text.Encoding.GetEncoding("shift_jis")))
 		Catch ex As Exception
-			ErrMsg(My.Resources.ErrorTextFile)
+			Throw New Exception(My.Resources.ErrorTextFile, ex)
 		Finally
 			Try
 				If TempFile <> "" Then
@@ -654,7 +652,13 @@ Partial Public Class frmDataView
 
 	Private Sub bgw_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgw.RunWorkerCompleted
 		m_pw.HideMessage()
-		InfMsg("データ出力処理が完了しました")
+		' A failed step ends the worker with its exception: its message is shown instead.
+		If e.Error IsNot Nothing Then
+			WriteTraceLogE(e.Error)
+			ErrMsg("{0}", e.Error.Message)
+		Else
+			InfMsg("データ出力処理が完了しました")
+		End If
 	End Sub
 
 	Private Sub ToolStripButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsb_Group.Click
@@ -754,6 +758,7 @@ Partial Public Class frmDataView
                 ReDim maxs(sumg.Count - 1)			'最大値用にサイズ設定
                 ReDim mins(sumg.Count - 1)			'最小値用にサイズ設定
                 ReDim cnts(1)						'件数用にサイズ設定
+                Dim seen(sumg.Count - 1) As Boolean
 
                 Dim keys(grg.Count - 1) As Object
                 For i As Integer = 0 To keys.Count - 1
@@ -781,12 +786,21 @@ Partial Public Class frmDataView
                             Next
                             For j As Integer = 0 To sumg.Count - 1
                                 sums(j) = 0
-                                maxs(j) = dr(i).Item(sumg(j))
-                                mins(j) = dr(i).Item(sumg(j))
+                                maxs(j) = 0
+                                mins(j) = 0
+                                seen(j) = False
                             Next
                             cnts(0) = 0
                         End If
                         For j As Integer = 0 To sumg.Count - 1
+                            ' A null value is left out of the total, the minimum and the maximum,
+                            ' which the group's first value that is not null seeds.
+                            If IsDBNull(dr(i).Item(sumg(j))) Then Continue For
+                            If Not seen(j) Then
+                                maxs(j) = dr(i).Item(sumg(j))
+                                mins(j) = dr(i).Item(sumg(j))
+                                seen(j) = True
+                            End If
                             sums(j) += dr(i).Item(sumg(j))
                             If maxs(j) < dr(i).Item(sumg(j)) Then
                                 maxs(j) = dr(i).Item(sumg(j))

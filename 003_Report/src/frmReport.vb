@@ -28,6 +28,8 @@ Public Class frmReport
         Public FileName As String
         Public ExcelVersion As Integer
         Public Msg As String
+        ' The ticked items, taken on the UI thread that owns the list.
+        Public Items As ListViewItem()
     End Structure
 
     ''' <summary>
@@ -353,12 +355,14 @@ Public Class frmReport
                 ' プログレスバーの更新とキャンセルボタン押下時の処理を追加する
                 AddHandler bw.DoWork, New DoWorkEventHandler(AddressOf Desc_DoWork)
                 AddHandler bw.ProgressChanged, New ProgressChangedEventHandler(AddressOf Export_ProgressChanged)
+                AddHandler bw.RunWorkerCompleted, Sub(s, ev) Export_RunWorkerCompleted(pw, ev)
             End With
 
             Dim arg As ExportArg
             arg.pw = pw
             arg.FileName = sfd.FileName
             arg.ExcelVersion = 9
+            arg.Items = ListView1.CheckedItems.Cast(Of ListViewItem).ToArray()
             ' IsBusy clears only once the worker's completion is handled on this thread, so the
             ' loop must pump messages. Without DoEvents it would never end and no progress message
             ' would show.
@@ -392,9 +396,9 @@ Public Class frmReport
         ' copied over the chosen file.
         Dim tempFileName As String = Path.GetTempFileName()
 
-        For Each li As ListViewItem In ListView1.CheckedItems
+        For Each li As ListViewItem In arg.Items
             ' メッセージを変更する
-            arg.Msg = "出力中です ... " + CStr(cnt) + "/" + CStr(ListView1.CheckedItems.Count)
+            arg.Msg = "出力中です ... " + CStr(cnt) + "/" + CStr(arg.Items.Length)
             ' Excelへの出力
             bw.ReportProgress(1, arg)
 
@@ -474,12 +478,14 @@ Public Class frmReport
                 ' プログレスバーの更新とキャンセルボタン押下時の処理を追加する
                 AddHandler bw.DoWork, New DoWorkEventHandler(AddressOf Export_DoWork)
                 AddHandler bw.ProgressChanged, New ProgressChangedEventHandler(AddressOf Export_ProgressChanged)
+                AddHandler bw.RunWorkerCompleted, Sub(s, ev) Export_RunWorkerCompleted(pw, ev)
             End With
 
             Dim arg As ExportArg
             arg.pw = pw
             arg.FileName = sfd.FileName
             arg.ExcelVersion = excelVer
+            arg.Items = ListView1.CheckedItems.Cast(Of ListViewItem).ToArray()
             bw.RunWorkerAsync(arg)
             ' 非同期処理中
             While bw.IsBusy
@@ -508,9 +514,9 @@ Public Class frmReport
         Dim errstr As String = ""
         Dim tempFileName As String = Path.GetTempFileName()
 
-        For Each li As ListViewItem In ListView1.CheckedItems
+        For Each li As ListViewItem In arg.Items
             ' メッセージを変更する
-            arg.Msg = "出力中です ... " + CStr(cnt) + "/" + CStr(ListView1.CheckedItems.Count)
+            arg.Msg = "出力中です ... " + CStr(cnt) + "/" + CStr(arg.Items.Length)
             ' Excelへの出力
             bw.ReportProgress(1, arg)
 
@@ -569,5 +575,15 @@ Public Class frmReport
                 ErrMsg(arg.Msg)
             End If
         End If
+    End Sub
+
+    ''' <summary>
+    ''' An exception that ended the worker: the progress window goes and the failure is shown.
+    ''' </summary>
+    Private Sub Export_RunWorkerCompleted(ByVal pw As ProgressWindow, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        If e.Error Is Nothing Then Return
+        Call WriteTraceLogE(e.Error)
+        pw.HideMessage()
+        ErrMsg("Excel の出力処理に失敗しました。")
     End Sub
 End Class

@@ -497,9 +497,9 @@ CONTINUE_ANOTHER_ROW:
             Exit Sub
         End Try
 
-        ' The batch takes %1 user, %2 password and %3 parameter file path. It deletes the
-        ' parameter file and then itself, with ping -n 2 giving about a one-second pause before
-        ' each delete.
+        ' The batch takes %1 user, %2 password and %3 parameter file path (quoted; %~3 is the path
+        ' without its quotes, for PARFILE). It deletes the parameter file and then itself, with
+        ' ping -n 2 giving about a one-second pause before each delete.
         Using bat As New StreamWriter(tmpBatRen, _
                                       False, _
                                       Encoding.GetEncoding("shift_jis"))
@@ -508,7 +508,7 @@ CONTINUE_ANOTHER_ROW:
                 .WriteLine("@ECHO OFF")
                 .WriteLine("TITLE エクスポート")
                 .WriteLine("PUSHD ""{0}""", Path)
-                .WriteLine("EXP %1/%2 PARFILE='%3'")
+                .WriteLine("EXP %1/%2 PARFILE='%~3'")
                 .WriteLine("@ping -n 2 localhost >NUL")
                 .WriteLine("DEL %3")
                 .WriteLine("POPD")

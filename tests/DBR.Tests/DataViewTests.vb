@@ -235,6 +235,12 @@ Public Class DataViewTests
                 Assert.Equal({"320000", "280000", "275000", "350000"}, Column(grid, "salary"))
                 group("", "")
 
+                ' A null value is left out: without 鈴木's salary, 開発部's minimum is 高橋's.
+                DirectCast(GetType(DataView.frmDataView).GetField("_DataTable", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(view), DataTable).Select("emp_id = 3")(0)("salary") = DBNull.Value
+                group("dept_id", "最小")
+                Assert.Equal({"320000", "280000", "250000", "350000"}, Column(grid, "salary"))
+                group("", "")
+
                 ' A numeric key column is a key, not a column to total.
                 Assert.Equal({"集計できる数値タイプのフィールドがありません"}, group("salary", "合計"))
             Finally

@@ -103,7 +103,8 @@ Public Class ExcelTests
                                    x.btnOK.PerformClick()
                                End Sub)
             Behind(view, "Export")
-            Ui.WaitFor(Function() d.Messages.Count > 0)
+            Dim worker As ComponentModel.BackgroundWorker = DirectCast(GetType(DataView.frmDataView).GetField("_bgw", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(view), ComponentModel.BackgroundWorker)
+            Ui.WaitFor(Function() d.Messages.Count > 0 AndAlso Not worker.IsBusy)
             Return d.Messages
         End Using
     End Function
@@ -129,6 +130,9 @@ Public Class ExcelTests
                     Assert.StartsWith("1,山田 太郎,ヤマダ タロウ,10,", lines(1))
                     Assert.EndsWith(",350000,「決算」担当", lines(5))
                 Next
+                ' A file that can't be written ends the export with its message alone.
+                IO.File.WriteAllText(Path.Combine(dir, "file"), "")
+                Assert.Equal({"テキストファイルの出力に失敗しました。"}, Export(view, "optCsv", Path.Combine(dir, "file", "社員.csv")))
 
                 ' A new Excel book: the caption row, the rows, borders round the table, fitted columns.
                 Dim xls As String = Path.Combine(dir, "社員.xls")

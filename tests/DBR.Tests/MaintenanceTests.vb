@@ -192,7 +192,7 @@ Public Class MaintenanceTests
             Dim files As String() = Started(messages)
             Assert.True(closed)
             Assert.EndsWith(".bat", files(0))
-            Assert.Equal({"@ECHO OFF", "TITLE エクスポート", "PUSHD """ & conf.Dir.TrimEnd("/"c) & """", "EXP %1/%2 PARFILE='%3'",
+            Assert.Equal({"@ECHO OFF", "TITLE エクスポート", "PUSHD """ & conf.Dir.TrimEnd("/"c) & """", "EXP %1/%2 PARFILE='%~3'",
                           "@ping -n 2 localhost >NUL", "DEL %3", "POPD", "@ping -n 2 localhost >NUL", "DEL """ & files(0) & """"}, ShiftJisLines(files(0)))
             Assert.Equal({"FILE=EXPDAT.DMP", "LOG=EXPDAT.DMP.LOG", "FULL=Y"}, ShiftJisLines(files(1)))
         End Using
