@@ -76,12 +76,12 @@ Public Class OptionForm
 
     End Function
 
-    Private Function GetStringFromIni(ByVal Section As String, ByVal Key As String) As String
+    Private Function GetStringFromIni(ByVal Section As String, ByVal Key As String, Optional ByVal DefaultValue As String = "") As String
 
         Dim szBuf As System.Text.StringBuilder
         szBuf = New System.Text.StringBuilder(1024)
 
-        GetPrivateProfileString(Section, Key, "", szBuf, szBuf.Capacity, m_iniFileName)
+        GetPrivateProfileString(Section, Key, DefaultValue, szBuf, szBuf.Capacity, m_iniFileName)
 
         Return szBuf.ToString()
 
@@ -129,8 +129,8 @@ Public Class OptionForm
         lbl_FontName.Text = GetStringFromIni("dataview", "font")
         lbl_FontStyle.Text = GetStringFromIni("dataview", "fontstyle")
         ' INI section names are case-insensitive, so "DataView" reads the same section as
-        ' "dataview".
-        lbl_FontSize.Text = CInt(GetStringFromIni("DataView", "fontsize"))
+        ' "dataview". A missing size is DbrIni's default, 12.
+        lbl_FontSize.Text = CInt(GetStringFromIni("DataView", "fontsize", "12"))
 
         FontPropReposition()
 

@@ -132,6 +132,14 @@ Public Class OptionTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub OpensBeforeAnyOptionWasSaved()
+        Using conf As New SampleConf(), o As New [Option].OptionForm()
+            o.Show()
+            Assert.Equal("12", o.lbl_FontSize.Text)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The config folder can be changed in the Basic and Advance editions only: the sample's Free
     ''' edition disables its group, which the test opens as those editions leave it.
