@@ -455,6 +455,12 @@ Public Class frmUser
             ErrMsg(My.Resources.ErrPasswordNotEqual)
             Exit Sub
         End If
+        ' A rename onto another account's file would overwrite it (a change of case alone names the
+        ' same file on Windows).
+        If String.Compare(Txt_Account.Text, strUpdateID, True) <> 0 AndAlso File.Exists(GetUserFileName(Txt_Account.Text)) Then
+            ErrMsg(My.Resources.CantInsertAlreadyExists)
+            Exit Sub
+        End If
 
         LoginAccountXDoc = CType(m_USFs(m_LoginUser), XDocument)
         UpdateAccountXDoc = CType(m_USFs(strUpdateID), XDocument)

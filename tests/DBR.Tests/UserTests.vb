@@ -140,6 +140,22 @@ Public Class UserTests
     End Sub
 
     <Fact>
+    Public Sub UpdateRefusesTheAccountOfAnotherUser()
+        Using conf As New SampleConf()
+            AddUser(conf, "tanaka", "pw")
+            AddUser(conf, "suzuki", "pw")
+            RunEditor(Para(), Sub(u, d)
+                                  SelectUser(u, "tanaka")
+                                  Fill(u, "田中", "suzuki", "pw")
+                                  u.ToolSt_Update.PerformClick()
+                                  Assert.Equal({"同じアカウントのユーザーが既に存在します。"}, d.Messages)
+                              End Sub)
+            Assert.Equal("Suzuki", Login(conf, "suzuki", "pw", "name"))
+            Assert.Equal("Tanaka", Login(conf, "tanaka", "pw", "name"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheLastAdminCannotBeRemoved()
         Using conf As New SampleConf()
             AddUser(conf, "tanaka", "pw")
