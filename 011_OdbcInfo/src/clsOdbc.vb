@@ -227,8 +227,10 @@ Public Class clsOdbc
                 If Me.m_schema <> "" Then
                     Call Me.ExecuteSql(SQL:="SET SCHEMA " & Me.m_schema)
                 Else
-                    Me.m_schema = xUser.Value.ToUpper()
+                    Me.m_schema = Me.m_DBuser.ToUpper()
                 End If
+            Else
+                Me.m_schema = Me.m_DBuser.ToUpper()
             End If
             xResult = Xml.Element("config").Element(GetRDBMSName).Element("database")
             If xResult IsNot Nothing Then
