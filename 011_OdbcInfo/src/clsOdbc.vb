@@ -1762,7 +1762,12 @@ Public Class clsOdbc
     Private Sub dbComplete(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
         Dim para As ArrayList = Nothing
 
-        If e.Result IsNot Nothing Then
+        ' An exception thrown after DbThread's Try (in the post-processing) is in Error, and
+        ' reading Result would throw it again.
+        If e.Error IsNot Nothing Then
+            para = New ArrayList
+            para.Add(e.Error)
+        ElseIf e.Result IsNot Nothing Then
             para = New ArrayList
             para.Add(e.Result)
         End If
