@@ -1340,8 +1340,8 @@ Public Class clsOdbc
     ''' <remarks></remarks>
     Private Function ExecuteSql(Optional SQL As String = "", Optional tot As Integer = -1) As Data.DataTable
         Dim dt As New Data.DataTable
-        Dim da As Odbc.OdbcDataAdapter
-        Dim cmd As Odbc.OdbcCommand
+        Dim da As Odbc.OdbcDataAdapter = Nothing
+        Dim cmd As Odbc.OdbcCommand = Nothing
 
         Try
             If SQL = "" Then SQL = _sql
@@ -1351,11 +1351,12 @@ Public Class clsOdbc
             End If
             da = New Odbc.OdbcDataAdapter(cmd)
             da.Fill(dt)
-            da.Dispose()
-            cmd.Dispose()
         Catch ex As Exception
             WriteTraceLogE(ex)
             Throw New Exception("ExecuteSql Error", ex)
+        Finally
+            If da IsNot Nothing Then da.Dispose()
+            If cmd IsNot Nothing Then cmd.Dispose()
         End Try
         Return dt
     End Function
@@ -1540,7 +1541,7 @@ Public Class clsOdbc
                             sqlCmt.Append("from sysobjects o")
                             sqlCmt.Append("inner join syscolumns c on o.id = c.id")
                             sqlCmt.Append("inner join sysproperties p on o.id=p.id and c.colid=p.smallid")
-                            sqlCmt.Append("where o.name='{0}' and c.name='{1}'", m_ObjName, cmt)
+                            sqlCmt.Append("where o.name='{0}' and c.name='{1}'", Replace(m_ObjName, "'", "''"), Replace(cmt, "'", "''"))
 
                         ElseIf ssVersion() >= 9 Then
                             'カラムコメントの取得
@@ -1548,7 +1549,7 @@ Public Class clsOdbc
                             sqlCmt.Append("from sys.objects o")
                             sqlCmt.Append("inner join sys.columns c on o.object_id = c.object_id")
                             sqlCmt.Append("inner join sys.extended_properties p on o.object_id=p.major_id and p.minor_id=c.column_id")
-                            sqlCmt.Append("where o.name='{0}' and c.name='{1}'", m_ObjName, cmt)
+                            sqlCmt.Append("where o.name='{0}' and c.name='{1}'", Replace(m_ObjName, "'", "''"), Replace(cmt, "'", "''"))
 
                         End If
                         dtResult = ExecuteSql(sqlCmt.ToString)
@@ -1751,6 +1752,7 @@ Public Class clsOdbc
         If m_Notify = 0 Then
             If e.Result Is Nothing Then
                 m_tec = 0
+                m_ex = Nothing
             Else
                 m_tec = -1
                 m_ex = CType(e.Result, Exception)
