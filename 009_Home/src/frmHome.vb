@@ -169,19 +169,17 @@ Public Class frmHome
         Dim p As IPlugin = CommonModules.LoadPlugin("OdbcInfo.dll", wthI)
         Dim ret As Integer
         Dim para As New ArrayList
+        ' This worker's own list: StartWorker gives the next worker a new one while a cancelled
+        ' worker may still be in this loop.
+        Dim objs As ArrayList = e.Argument
 
-        For i As Integer = 0 To m_objs.Count - 1
+        For i As Integer = 0 To objs.Count - 1
             para.Clear()
             para.Add(m_LogonUser)
             para.Add(m_LogonPass)
             para.Add(m_ConfigPass)
-            ' StartWorker clears m_objs while a cancelled worker may still be in this loop, so the
-            ' count is checked again before indexing.
-            If i > m_objs.Count - 1 Then
-                Exit For
-            End If
-            para.Add(m_objs(i).o.Type)
-            para.Add(m_objs(i).o.object)
+            para.Add(objs(i).o.Type)
+            para.Add(objs(i).o.object)
             para.Add(1)
             para.Add(0)
             ' Same lock as wtProgressChanged. The report carries the table that this Run filled:
@@ -196,7 +194,7 @@ Public Class frmHome
                 ' Percent of objects done before this one: i = 3 of 8 gives Int(37.5) = 37.
                 ' Reported only when Run returns 0.
                 CType(sender, System.ComponentModel.BackgroundWorker).ReportProgress( _
-                Int(i * 100 / (m_objs.Count)), dt)
+                Int(i * 100 / (objs.Count)), dt)
             End If
 
             System.Threading.Thread.Sleep(10)
@@ -264,7 +262,7 @@ Public Class frmHome
             wt.CancelAsync()
             wt = Nothing
         End If
-        m_objs.Clear()
+        m_objs = New ArrayList
         Dim t As Integer
         For Each lv As ListView In m_Lvs.Values
             For Each i As ListViewItem In lv.Items
@@ -284,7 +282,7 @@ Public Class frmHome
         AddHandler wt.RunWorkerCompleted, AddressOf wtWorkerCompleted
         wt.WorkerReportsProgress = True
         wt.WorkerSupportsCancellation = True
-        wt.RunWorkerAsync()
+        wt.RunWorkerAsync(m_objs)
     End Sub
 
 #End Region
