@@ -48,9 +48,12 @@ Public Class ProgressForm
             Dim b = My.Resources.ResourceManager.GetObject(str(index))
             Dim m As New System.IO.MemoryStream(CType(b, Byte()))
 
+            Dim old As Image = im
             im = New Bitmap(m)
             p.Image = im
             p2.Image = im
+            ' The previous showing's indicator, in neither box now, is released.
+            If old IsNot Nothing Then old.Dispose()
 
             p.Size = im.Size
             p2.Size = im.Size

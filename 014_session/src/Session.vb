@@ -122,6 +122,7 @@ Public Class Session
         _mainForm = New frmSession(para)
         ' ShowDialog blocks until the user closes the form, so Run returns only afterward.
         _mainForm.ShowDialog()
+        _mainForm.Dispose()
         Return 0
     End Function
 

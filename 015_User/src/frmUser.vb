@@ -896,6 +896,7 @@ Public Class frmUser
         Dim dlg As New frmOverWrite(src, dst, img)
 
         Dim ans As System.Windows.Forms.DialogResult = dlg.ShowDialog(Me)
+        dlg.Dispose()
 
         If ans = Windows.Forms.DialogResult.Ignore Then
             bAllYes = True
