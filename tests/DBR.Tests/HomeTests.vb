@@ -388,6 +388,26 @@ Public Class HomeTests
     End Sub
 
     <Fact>
+    Public Sub AFoundFolderOpensItselfOnDoubleClick()
+        Using conf As New SampleConf()
+            ' 追加 is third in the root's list, at index 2, サンプル's id.
+            AddFolders(conf, "7", "1", "追加")
+            Dim main As DBR.frmDBR = Ui.LogIn()
+            Try
+                Dim home As Home.frmHome = HomeOf(main)
+                Open(home, "管理者")
+                home.ToolSt_Txt_Search.Text = "追加"
+                Key(home.ToolSt_Txt_Search.TextBox, Keys.Enter)
+                SelectOnly(List(home), "追加")
+                Ui.Raise(List(home), "OnDoubleClick", EventArgs.Empty)
+                Assert.Equal("管理者\追加", home.TreeView1.SelectedNode.FullPath)
+            Finally
+                Ui.Close(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ActsReloadRenameRecolourAndSaveForTheNextSession()
         Using conf As New SampleConf()
             Dim main As DBR.frmDBR = Ui.LogIn()
