@@ -54,7 +54,7 @@ Public Class ListViewItemComparer
         Friend hbm As IntPtr
         Friend cchTextMax As Integer
         Friend fmt As Integer
-        Friend lParam As Integer
+        Friend lParam As IntPtr
         Friend iImage As Integer
         Friend iOrder As Integer
     End Structure
@@ -153,7 +153,7 @@ Public Class ListViewItemComparer
             p = SendMessage(m_lv.Handle, LVM_GETHEADER, IntPtr.Zero, IntPtr.Zero)
 
             'イメージリストを割り当てる
-            SendMessage(p, HDM_SETIMAGELIST, IntPtr.Zero, m_lv.SmallImageList.Handle)
+            SendMessage(p, HDM_SETIMAGELIST, IntPtr.Zero, If(m_lv.SmallImageList Is Nothing, IntPtr.Zero, m_lv.SmallImageList.Handle))
 
             'すべての列の設定を消す
             Dim i As Integer

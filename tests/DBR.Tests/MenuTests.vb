@@ -363,6 +363,20 @@ Public Class MenuTests
     End Sub
 
     <Fact>
+    Public Sub AListWithoutImagesSortsByTheClickedColumn()
+        Using lv As New ListView With {.View = View.Details}
+            lv.Columns.Add("名前")
+            lv.Items.Add("b")
+            lv.Items.Add("a")
+            Dim sorter As New ListViewItemComparer(lv)
+            lv.ListViewItemSorter = sorter
+            sorter.Col = 0
+            lv.Sort()
+            Assert.Equal({"a", "b"}, Names(lv))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ANonAdministratorIsRefused()
         Using conf As New SampleConf()
             conf.EditUserFile(Sub(usr) usr.Element("user").Element("login").Element("management").Value = "0")
