@@ -574,7 +574,7 @@ Public Class frmMenu
         For Each it As ListViewItem In Me.ListView1.SelectedItems
             m_fakeClipBoard.Items.Add(CType(it.Clone, ListViewItem)).Selected = True
             ' Shows the cut items dimmed until the clipboard is cleared.
-            it.ImageIndex += m_UsuiOffset
+            If it.ImageIndex < m_UsuiOffset Then it.ImageIndex += m_UsuiOffset
         Next
         m_fakeClipStatus = 2
         m_fakeClipSource = Me.TreeView1.SelectedNode
@@ -596,8 +596,17 @@ Public Class frmMenu
                 Call ItemCopyToUsr(Me.TreeView1.SelectedNode, m_fakeClipBoard)
                 Call EncodeUsrFile(CType(Me.TreeView1.SelectedNode.Tag, XDocument), GetUserFileName(GetLoginInfo(TreeView1.SelectedNode.Tag, "account")), "")
                 ' For a cut, the source is removed and saved after the copy, and the clipboard
-                ' is cleared. A copy stays on the clipboard and can be pasted again.
-                If m_fakeClipStatus = 2 Then
+                ' is cleared. A cut from the root is removed from every other account. A copy
+                ' stays on the clipboard and can be pasted again.
+                If m_fakeClipStatus = 2 AndAlso m_fakeClipSource.Parent Is Nothing Then
+                    For Each Tn As TreeNode In Me.TreeView1.Nodes(0).Nodes
+                        If Tn IsNot Me.TreeView1.SelectedNode Then
+                            Call DeleteFromUsr(Tn, m_fakeClipBoard)
+                            Call EncodeUsrFile(CType(Tn.Tag, XDocument), GetUserFileName(GetLoginInfo(Tn.Tag, "account")), "")
+                        End If
+                    Next
+                    Call ClearFakeClipBoard()
+                ElseIf m_fakeClipStatus = 2 Then
                     Call DeleteFromUsr(m_fakeClipSource, m_fakeClipBoard)
                     Call EncodeUsrFile(CType(m_fakeClipSource.Tag, XDocument), GetUserFileName(GetLoginInfo(m_fakeClipSource.Tag, "account")), "")
                     Call ClearFakeClipBoard()

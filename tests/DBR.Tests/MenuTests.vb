@@ -311,10 +311,16 @@ Public Class MenuTests
                                         SelectOnly(m.ListView1, "v_employee")
                                         DragTo(m, adminNode)
 
-                                        ' Renamed through the root, the last change: in both accounts.
+                                        ' Renamed through the root: in both accounts.
                                         m.TreeView1.SelectedNode = root
                                         SelectOnly(m.ListView1, "department")
                                         Rename(m, "部門")
+
+                                        ' Cut through the root and pasted onto 一般: it leaves 管理者.
+                                        SelectOnly(m.ListView1, "bigdata")
+                                        m.ToolSt_Btn_ItemCut.PerformClick()
+                                        m.TreeView1.SelectedNode = otherNode
+                                        m.ToolSt_Btn_ItemPaste.PerformClick()
                                     End Sub,
                                     Sub(main)
                                         Dim home As Home.frmHome = main.MdiChildren.OfType(Of Home.frmHome).Single()
@@ -325,8 +331,7 @@ Public Class MenuTests
             Assert.Equal("部門|TABLE|2|", admin("department"))
             Assert.Equal("社員|TABLE|2|", admin("employee"))
             Assert.Equal("社員一覧|VIEW|1|", admin("v_employee"))
-            Assert.Equal("大量データ|TABLE|1|", admin("bigdata"))
-            Assert.Equal(4, admin.Count)
+            Assert.Equal(3, admin.Count)
             Assert.Equal("部門|TABLE|1|部署の一覧", other("department"))
             Assert.Equal("社員一覧|VIEW|1|", other("v_employee"))
             Assert.Equal("大量データ|TABLE|1|", other("bigdata"))
