@@ -117,7 +117,7 @@ Public Class clsMenu
 
         ' RestoreBounds gives the host's normal bounds even when it is maximized or minimized, so
         ' the dialog gets a usable restore size.
-        _mainForm.Location = _host.MainForm.PointToScreen(_host.MainForm.RestoreBounds.Location)
+        _mainForm.Location = _host.MainForm.RestoreBounds.Location
         _mainForm.Size = _host.MainForm.RestoreBounds.Size
         ' The window state is copied after location and size, so restoring the dialog returns it
         ' to the host's normal bounds.
