@@ -498,6 +498,10 @@ Public Class frmEditAccept
             e.Graphics.DrawImage(e.Node.TreeView.ImageList.Images(e.Node.ImageIndex), New Point(BackRect.X + 1 + 16, BackRect.Y))
         End If
 
+        ' The brushes and pens are made for this one node.
+        For Each d As IDisposable In New IDisposable() {FocusBrush, TextBrush, UnfocusBrush, FillBrush, EraseBrush, FocusPen, UnfocusPen}
+            d.Dispose()
+        Next
     End Sub
 
     Private Sub TreeView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TreeView1.MouseDown
@@ -650,6 +654,7 @@ Public Class frmEditAccept
             End If
 
         End If
+        fp.Dispose()
     End Sub
 
 
