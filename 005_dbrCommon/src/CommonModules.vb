@@ -1024,6 +1024,7 @@ Public Module CommonModules
             g = Graphics.FromImage(bm)
             CheckBoxRenderer.DrawCheckBox(g, New Point(2, 2), cb)
             g.Save()
+            g.Dispose()
 
             il.Images.Add(bm)
         Next

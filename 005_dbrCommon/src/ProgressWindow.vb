@@ -188,6 +188,7 @@ Public Class ProgressWindow
         If pctbox IsNot Nothing Then
             Try
                 pctbox.Dispose()
+                screen.Dispose()
             Catch ex As Exception
             End Try
             pctbox = Nothing

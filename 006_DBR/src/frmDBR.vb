@@ -360,6 +360,7 @@ Public Class frmDBR
 
         Dim p As New AboutBox1
         p.ShowDialog()
+        p.Dispose()
     End Sub
 
 #Region "ツリー操作"
@@ -386,6 +387,7 @@ Public Class frmDBR
         Catch ex As Exception
             ' On False the caller keeps the panel hidden, and the previous tree contents stay
             ' untouched.
+            WriteTraceLogE(ex)
             Return False
         End Try
 
