@@ -458,10 +458,10 @@ Public Class ExcelCOM
             Dim tmpFileName As String = Path.GetTempFileName
             c1fg.SaveExcel(tmpFileName, e1)
 
-            AddHeader(tmpFileName, dtDesc, objinf)
-
-
-            If m_FirstOut Then
+            ' A table whose headers could not be added is not written.
+            If Not AddHeader(tmpFileName, dtDesc, objinf) Then
+                errstr = "Excel の実行中にエラーが発生しました"
+            ElseIf m_FirstOut Then
                 '1st data out
                 File.Copy(tmpFileName, FileName, True)
 
@@ -520,7 +520,7 @@ Public Class ExcelCOM
 
 
                 Catch ex As Exception
-                    Return "Excel の実行中にエラーが発生しました"
+                    errstr = "Excel の実行中にエラーが発生しました"
                 Finally
                     If Not (xlSBook Is Nothing) Then
                         ' Close(False) discards changes without a prompt; the result was already
@@ -548,7 +548,7 @@ Public Class ExcelCOM
                 End Try
             End If
             File.Delete(tmpFileName)
-            dt.Dispose()
+            If dt IsNot Nothing Then dt.Dispose()
             c1fg.Dispose()
             f.Dispose()
 
@@ -560,7 +560,7 @@ Public Class ExcelCOM
             Return "エラーが発生しました"
         End If
 
-        Return ""
+        Return errstr
 
     End Function
 
