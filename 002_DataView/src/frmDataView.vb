@@ -253,11 +253,7 @@ Partial Public Class frmDataView
 				If Records <= 65535 Then			'65536(ヘッダー除く) = 65537(ヘッダーを含む)のとき
 					ExcelFormat = 1					'1-以前の形式、2-シート
 				ElseIf Records = 65536 Then
-					If m_ExcelVer <= 11 Then		'Excel2000~2003以前なら
-						ExcelFormat = 2				'1-以前の形式、2-シート
-					Else
-						ExcelFormat = 2
-					End If
+					ExcelFormat = 2					'1-以前の形式、2-シート
 				ElseIf 65537 <= Records And Records <= 1048576 Then
 					ExcelFormat = 2
 				ElseIf 1048577 <= Records Then		'それ以上の行数なら、エラーメッセージをだしてReturn
