@@ -317,7 +317,7 @@ Public Class frmConfig_DB2
     ' ドライバコンボボックスの作成
     Private Sub GetDriver()
 
-        Const PG_KEY As String = "SOFTWARE\ODBC\ODBCINST.INI\ODBC Drivers"
+        Const DRIVERS_KEY As String = "SOFTWARE\ODBC\ODBCINST.INI\ODBC Drivers"
         Dim regKey As RegistryKey
         Dim Key As String
         Dim ns As NullReferenceException
@@ -325,7 +325,7 @@ Public Class frmConfig_DB2
         Try
             ' If the key is absent, regKey is Nothing and GetValueNames throws
             ' NullReferenceException, which is rethrown below.
-            regKey = Registry.LocalMachine.OpenSubKey(PG_KEY)
+            regKey = Registry.LocalMachine.OpenSubKey(DRIVERS_KEY)
             '値の名前を配列で取得し、
             'すべての値について継続
             For Each Key In regKey.GetValueNames()
