@@ -343,10 +343,10 @@ Public Class frmConfig_MSSQLServer
             Next
             Drivers.Close()
 
-        Catch args As System.NullReferenceException
-            Throw New System.Exception("Nullエラー", args)
-        Catch args As System.Exception
-            Throw New System.Exception("システムエラー", args)
+        Catch ex As System.NullReferenceException
+            Throw New System.Exception("Nullエラー", ex)
+        Catch ex As System.Exception
+            Throw New System.Exception("システムエラー", ex)
         End Try
 
     End Sub
@@ -463,13 +463,13 @@ Public Class frmConfig_MSSQLServer
 
     'SQL実行
     Private Function ExecuteSQL(ByVal Sql As String) As DataTable
-        Dim ds As New DataTable()
+        Dim dt As New DataTable()
         Dim cmd As OdbcCommand = New OdbcCommand(Sql, _con)
         Dim da As OdbcDataAdapter = New OdbcDataAdapter(cmd)
-        da.Fill(ds)
+        da.Fill(dt)
         da.Dispose()
         cmd.Dispose()
-        Return ds
+        Return dt
     End Function
 
 #End Region
