@@ -300,22 +300,22 @@ Public Class frmConfig_Oracle
     ''' 32-bit process sees the 32-bit driver list through registry redirection.
     ''' </summary>
     Private Sub GetDriver()
-        Const registPath1 As String = _
+        Const registPath As String = _
             "SOFTWARE\ODBC\ODBCINST.INI\ODBC Drivers"
 
         Try
-            Dim regKey1 As Microsoft.Win32.RegistryKey = _
-                Microsoft.Win32.Registry.LocalMachine.OpenSubKey(registPath1)
+            Dim regKey As Microsoft.Win32.RegistryKey = _
+                Microsoft.Win32.Registry.LocalMachine.OpenSubKey(registPath)
 
             'キー内にある値（Name property）を取得する
-            For Each valName As String In regKey1.GetValueNames
+            For Each valName As String In regKey.GetValueNames
                 If valName.ToString.IndexOf("Oracle in") <> -1 Then
                     Cmb_Driver.Items.Add(valName)
                 End If
             Next
 
             '閉じる
-            regKey1.Close()
+            regKey.Close()
 
         Catch ex As System.NullReferenceException
             ' A missing key makes OpenSubKey return Nothing. The resulting NullReferenceException
@@ -415,9 +415,7 @@ Public Class frmConfig_Oracle
             Dim pl As plugin.IPlugin = _
                 DirectCast(asm.CreateInstance(name), plugin.IPlugin)
 
-            Dim ph As plugin.IPluginHost = host
-
-            pl.Host = ph
+            pl.Host = host
 
             Return pl
 
