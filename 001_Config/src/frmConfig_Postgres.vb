@@ -430,15 +430,15 @@ Public Class frmConfig_Postgres
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub CreateConfig()
-        Dim root As XElement
+        Dim node As XElement
         '全体ノードの取得（ファイルの読み込みはcnfモジュールグローバル変数をロード中に行う) 
 
         'RDBMS用の項目を削除
-        root = cnf.Element("config").Element(dbr_Common.CommonModules.GetRDBMSName)
+        node = cnf.Element("config").Element(dbr_Common.CommonModules.GetRDBMSName)
         ' The old section is removed first so the document never holds two sections for the same
         ' RDBMS. The new one is appended at the end of config.
-        If Not root Is Nothing Then
-            root.Remove()
+        If Not node Is Nothing Then
+            node.Remove()
         End If
 
         ' ODBC接続用文字列作成
