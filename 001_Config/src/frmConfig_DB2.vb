@@ -330,7 +330,7 @@ Public Class frmConfig_DB2
             'すべての値について継続
             For Each Key In regKey.GetValueNames()
                 'DB2 のドライバを追加
-                If Key.ToString.IndexOf("DB2", StringComparison.CurrentCultureIgnoreCase) <> -1 Then
+                If Key.IndexOf("DB2", StringComparison.CurrentCultureIgnoreCase) <> -1 Then
                     Me.Cmb_Driver.Items.Add(Key)
                 End If
             Next Key

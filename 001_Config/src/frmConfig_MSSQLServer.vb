@@ -337,7 +337,7 @@ Public Class frmConfig_MSSQLServer
             For Each name As String In Drivers.GetValueNames
                 ' Keeps any driver name containing "SQL Server" in any case, e.g. plain "SQL
                 ' Server".
-                If name.ToString.IndexOf("SQL SERVER", System.StringComparison.CurrentCultureIgnoreCase) <> -1 Then
+                If name.IndexOf("SQL SERVER", System.StringComparison.CurrentCultureIgnoreCase) <> -1 Then
                     Me.Cmb_Driver.Items.Add(name)
                 End If
             Next

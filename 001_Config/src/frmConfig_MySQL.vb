@@ -303,7 +303,7 @@ Public Class frmConfig_MySQL
 
             For Each Value In regKey.GetValueNames
                 ' Only driver names containing MySQL, in any letter case, are offered.
-                If Value.ToString.IndexOf("MySQL", _
+                If Value.IndexOf("MySQL", _
                           StringComparison.CurrentCultureIgnoreCase) <> -1 Then
 
                     Cmb_Driver.Items.Add(Value)

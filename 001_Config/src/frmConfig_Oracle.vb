@@ -309,7 +309,7 @@ Public Class frmConfig_Oracle
 
             'キー内にある値（Name property）を取得する
             For Each valName As String In regKey.GetValueNames
-                If valName.ToString.IndexOf("Oracle in") <> -1 Then
+                If valName.IndexOf("Oracle in") <> -1 Then
                     Cmb_Driver.Items.Add(valName)
                 End If
             Next

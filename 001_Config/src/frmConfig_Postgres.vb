@@ -407,7 +407,7 @@ Public Class frmConfig_Postgres
             For Each key In rkey.GetValueNames()
                 ' Case-insensitive substring match, so every installed driver whose name contains
                 ' PostgreSQL is listed.
-                If key.ToString.IndexOf("PostgreSQL", StringComparison.CurrentCultureIgnoreCase) <> -1 Then
+                If key.IndexOf("PostgreSQL", StringComparison.CurrentCultureIgnoreCase) <> -1 Then
                     Cmb_Driver.Items.Add(key)
                 End If
             Next
