@@ -671,7 +671,7 @@ Partial Public Class frmDataView
     ''' </summary>
     Private Sub Group(ByVal sender As Object)
 		Static fGroup As frmGroup = Nothing
-		Static _DataTableOld As DataTable = Nothing				'グループ化結果のデータテーブル
+		Static GroupedTable As DataTable = Nothing				'グループ化結果のデータテーブル
 		If fGroup Is Nothing Then
 			fGroup = New frmGroup(C1FlexGrid1.Cols)
 		End If
@@ -685,31 +685,31 @@ Partial Public Class frmDataView
                 'DataTable を使用したグループ化
                 Dim m_pw As ProgressWindow = New ProgressWindow(Me.MdiParent)
                 m_pw.ShowMessage(ProgressWindow.LockType.useSetRedraw)
-                _DataTableOld = New DataTable
+                GroupedTable = New DataTable
 
 				Dim grp As String = ""
-                Dim grg As New ArrayList								'グループ化キー
+                Dim keyCols As New ArrayList								'グループ化キー
                 Dim sumg As New ArrayList								'集計対象項目
 				If fGroup.GroupBox1.Enabled And fGroup.cmbCols1.SelectedValue <> "" Then
 					grp += "," + fGroup.cmbCols1.SelectedValue + " ASC"
-					_DataTableOld.Columns.Add(fGroup.cmbCols1.SelectedValue, GetType(System.String)).Caption = fGroup.cmbCols1.Text
-                    grg.Add(fGroup.cmbCols1.SelectedValue)
+					GroupedTable.Columns.Add(fGroup.cmbCols1.SelectedValue, GetType(System.String)).Caption = fGroup.cmbCols1.Text
+                    keyCols.Add(fGroup.cmbCols1.SelectedValue)
 				End If
 				If fGroup.GroupBox2.Enabled And fGroup.cmbCols2.SelectedValue <> "" Then
 					' Key columns take the source column's name (the numeric columns below are
 					' checked against it) and its caption. A second or third key equal to an
 					' earlier one is ignored, so each key column exists only once.
-					If Not _DataTableOld.Columns.Contains(fGroup.cmbCols2.SelectedValue) Then
+					If Not GroupedTable.Columns.Contains(fGroup.cmbCols2.SelectedValue) Then
                         grp += "," + fGroup.cmbCols2.SelectedValue + " ASC"
-                        _DataTableOld.Columns.Add(fGroup.cmbCols2.SelectedValue, GetType(System.String)).Caption = fGroup.cmbCols2.Text
-                        grg.Add(fGroup.cmbCols2.SelectedValue)
+                        GroupedTable.Columns.Add(fGroup.cmbCols2.SelectedValue, GetType(System.String)).Caption = fGroup.cmbCols2.Text
+                        keyCols.Add(fGroup.cmbCols2.SelectedValue)
                     End If
 				End If
 				If fGroup.GroupBox3.Enabled And fGroup.cmbCols3.SelectedValue <> "" Then
-					If Not _DataTableOld.Columns.Contains(fGroup.cmbCols3.SelectedValue) Then
+					If Not GroupedTable.Columns.Contains(fGroup.cmbCols3.SelectedValue) Then
                         grp += "," + fGroup.cmbCols3.SelectedValue + " ASC"
-                        _DataTableOld.Columns.Add(fGroup.cmbCols3.SelectedValue, GetType(System.String)).Caption = fGroup.cmbCols3.Text
-                        grg.Add(fGroup.cmbCols3.SelectedValue)
+                        GroupedTable.Columns.Add(fGroup.cmbCols3.SelectedValue, GetType(System.String)).Caption = fGroup.cmbCols3.Text
+                        keyCols.Add(fGroup.cmbCols3.SelectedValue)
                     End If
 				End If
 				If grp <> "" Then
@@ -722,25 +722,25 @@ Partial Public Class frmDataView
                 Dim dr() As DataRow = _DataTable.Select("", grp)
 
                 If fGroup.SummaryType = "件数" Then
-                    With _DataTableOld.Columns.Add("COUNT", GetType(System.Decimal))
+                    With GroupedTable.Columns.Add("COUNT", GetType(System.Decimal))
                         .Caption = "件数"
                     End With
                 Else
-                    Dim kahp As Boolean = False
+                    Dim hasNumeric As Boolean = False
                     For i As Integer = 0 To _DataTable.Columns.Count - 1
                         ' Only Decimal, Single and Double columns are aggregated, so integer
                         ' columns are left out. Data column i is grid column i + 1 because grid
                         ' column 0 is the fixed column.
-                        If isNumericColumn(_DataTable.Columns(i).DataType.ToString()) AndAlso Not _DataTableOld.Columns.Contains(_DataTable.Columns(i).ColumnName) Then
+                        If isNumericColumn(_DataTable.Columns(i).DataType.ToString()) AndAlso Not GroupedTable.Columns.Contains(_DataTable.Columns(i).ColumnName) Then
                             ' _DataTable の列の型が数値なら定義する
-                            With _DataTableOld.Columns.Add(_DataTable.Columns(i).ColumnName, GetType(System.Decimal))
+                            With GroupedTable.Columns.Add(_DataTable.Columns(i).ColumnName, GetType(System.Decimal))
                                 .Caption = C1FlexGrid1.Cols(i + 1).Caption & "(" & fGroup.SummaryType & ")"
                             End With
                             sumg.Add(i)
-                            kahp = True
+                            hasNumeric = True
                         End If
                     Next
-                    If Not kahp Then
+                    If Not hasNumeric Then
                         '集計できる列がない場合
                         m_pw.HideMessage()
                         ErrMsg("集計できる数値タイプのフィールドがありません")
@@ -756,7 +756,7 @@ Partial Public Class frmDataView
                 ReDim cnts(1)						'件数用にサイズ設定
                 Dim seen(sumg.Count - 1) As Boolean
 
-                Dim keys(grg.Count - 1) As Object
+                Dim keys(keyCols.Count - 1) As Object
                 For i As Integer = 0 To keys.Count - 1
                     keys(i) = Nothing
                 Next
@@ -765,7 +765,7 @@ Partial Public Class frmDataView
                 ' whose count is 0. The other modes reach the final addrow in the Else branch and
                 ' add one row of zeros.
                 If dr.Count = 0 AndAlso fGroup.SummaryType = "件数" Then
-                    Call addrow(_DataTableOld, keys, fGroup.SummaryType, sums, maxs, mins, cnts)
+                    Call addrow(GroupedTable, keys, fGroup.SummaryType, sums, maxs, mins, cnts)
                 Else
                     For i As Integer = 0 To dr.Count - 1
                         Application.DoEvents()
@@ -773,12 +773,12 @@ Partial Public Class frmDataView
                         ' then the keys are taken from the new row and the sums, count and min/max
                         ' seeds are reset. Example: keys A, A, B with values 1, 2, 5 give totals
                         ' A=3 and B=5, and averages A=1.5 and B=5.
-                        If i = 0 OrElse KeyBreak(dr(i), keys, grg) Then
+                        If i = 0 OrElse KeyBreak(dr(i), keys, keyCols) Then
                             If i > 0 Then
-                                Call addrow(_DataTableOld, keys, fGroup.SummaryType, sums, maxs, mins, cnts)
+                                Call addrow(GroupedTable, keys, fGroup.SummaryType, sums, maxs, mins, cnts)
                             End If
-                            For j As Integer = 0 To grg.Count - 1
-                                keys(j) = dr(i).Item(grg(j))
+                            For j As Integer = 0 To keyCols.Count - 1
+                                keys(j) = dr(i).Item(keyCols(j))
                             Next
                             For j As Integer = 0 To sumg.Count - 1
                                 sums(j) = 0
@@ -808,10 +808,10 @@ Partial Public Class frmDataView
                         cnts(0) += 1
                     Next
                     '最後のグループを追加する
-                    Call addrow(_DataTableOld, keys, fGroup.SummaryType, sums, maxs, mins, cnts)
+                    Call addrow(GroupedTable, keys, fGroup.SummaryType, sums, maxs, mins, cnts)
                 End If
 
-                C1FlexGrid1.DataSource = _DataTableOld
+                C1FlexGrid1.DataSource = GroupedTable
                 m_pw.HideMessage()
 			Else
 				sender.checked = False
@@ -821,9 +821,9 @@ Partial Public Class frmDataView
 			' Rebinding regenerates the columns (AutoGenerateColumns is True), so the comment
 			' captions must be applied again.
 			Call SetGridCaption()
-			If Not _DataTableOld Is Nothing Then
-				_DataTableOld.Dispose()
-				_DataTableOld = Nothing
+			If Not GroupedTable Is Nothing Then
+				GroupedTable.Dispose()
+				GroupedTable = Nothing
 			End If
 
 			fSort = Nothing			'また一から順序を聞くことにする
