@@ -893,19 +893,19 @@ Partial Public Class frmDataView
     'キーの内容が違う場合Trueを返す
     Private Function KeyBreak(ByRef dr As DataRow, ByRef pkey() As Object, ByRef kcs As ArrayList) As Boolean
         Dim i As Integer
-        Dim zu As Object, ab As Object
+        Dim cur As Object, prev As Object
         For i = 0 To kcs.Count - 1
-            zu = dr.Item(kcs(i))					'取り出した値
-            ab = pkey(i)							'前回の値
+            cur = dr.Item(kcs(i))					'取り出した値
+            prev = pkey(i)							'前回の値
             ' Two DBNulls count as the same key, and a DBNull paired with a value counts as a
             ' break.
-            If IsDBNull(zu) And IsDBNull(ab) Then
+            If IsDBNull(cur) And IsDBNull(prev) Then
                 Continue For
             End If
-            If IsDBNull(zu) Xor IsDBNull(ab) Then
+            If IsDBNull(cur) Xor IsDBNull(prev) Then
                 Return True
             End If
-            If zu <> ab Then
+            If cur <> prev Then
                 Return True
             End If
         Next
@@ -933,10 +933,10 @@ Partial Public Class frmDataView
 		' ダブルクリックされた位置がセルかどうかを調べます。
 		If C1FlexGrid1.HitTest.Type = HitTestTypeEnum.Cell Then
 			'セルの内容を詳細ウィンドウに表示する
-			Dim dr As New frmDetail()
-			dr.TextBox1.Text = C1FlexGrid1.Rows(C1FlexGrid1.Row)(C1FlexGrid1.Col).ToString()
-			dr.Text = C1FlexGrid1.Cols(C1FlexGrid1.Col).Caption
-			dr.ShowDialog()				'ダイアログボックスを表示
+			Dim fDetail As New frmDetail()
+			fDetail.TextBox1.Text = C1FlexGrid1.Rows(C1FlexGrid1.Row)(C1FlexGrid1.Col).ToString()
+			fDetail.Text = C1FlexGrid1.Cols(C1FlexGrid1.Col).Caption
+			fDetail.ShowDialog()				'ダイアログボックスを表示
 		End If
 	End Sub
 
@@ -1041,10 +1041,10 @@ Partial Public Class frmDataView
         If sfd.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             System.Windows.Forms.Application.DoEvents()
             m_pw.ShowMessage(ProgressWindow.LockType.useSetRedraw)
-            Dim ex As New ExcelCOM(m_LogonUser, m_LogonPass, m_ConfigPass, 0)
+            Dim excel As New ExcelCOM(m_LogonUser, m_LogonPass, m_ConfigPass, 0)
             Dim ErrM As String
             ' An empty string means success; anything else is the message to show.
-            ErrM = ex.DescribeTable(sfd.FileName, Me.objInf)
+            ErrM = excel.DescribeTable(sfd.FileName, Me.objInf)
             m_pw.HideMessage()
             If ErrM = "" Then
                 InfMsg("定義情報出力処理が終了しました。")
