@@ -224,7 +224,7 @@ Partial Public Class frmDataView
 		Dim Columns As Integer								'列数
 
 		Static ExportevWindow As frmExport = Nothing		'エクスポートイベントウィンドウ
-		Dim adgw As bgwArg
+		Dim arg As bgwArg
 		Dim sfd As SaveFileDialog
 
 		'**********************************************
@@ -291,12 +291,12 @@ Partial Public Class frmDataView
 					sfd.FileName = objInf.Name
 					sfd.OverwritePrompt = True
 					sfd.CheckFileExists = False
-					adgw.Type = "BOOK"
+					arg.Type = "BOOK"
 				Else
 					sfd.FileName = ""
 					sfd.OverwritePrompt = False
 					sfd.CheckFileExists = True
-					adgw.Type = "SHEET"
+					arg.Type = "SHEET"
 				End If
 				sfd.RestoreDirectory = True
 				If sfd.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -328,9 +328,9 @@ Partial Public Class frmDataView
 						End If
 				End If
 					m_pw.ShowMessage(ProgressWindow.LockType.useSetRedraw)
-					adgw.FileName = sfd.FileName
-					adgw.ExcelFormat = ExcelFormat
-					bgw.RunWorkerAsync(adgw)
+					arg.FileName = sfd.FileName
+					arg.ExcelFormat = ExcelFormat
+					bgw.RunWorkerAsync(arg)
 				End If
 			End If
 			' TEXT and CSV differ only in the dialog filter and the Type tag. ExportText writes
@@ -338,18 +338,18 @@ Partial Public Class frmDataView
 			If ExportevWindow.optText.Checked Or ExportevWindow.optCsv.Checked Then
 				If ExportevWindow.optText.Checked Then
 					sfd.Filter = "テキストファイル (*.txt)|*.txt|すべてのファイル (*.*)|*.*"
-					adgw.Type = "TEXT"
+					arg.Type = "TEXT"
 				Else
 					sfd.Filter = "CSV ファイル (*.csv)|*.csv|すべてのファイル (*.*)|*.*"
-					adgw.Type = "CSV"
+					arg.Type = "CSV"
 				End If
 				sfd.FilterIndex = 1
 				sfd.FileName = objInf.Name			'ファイル名
 				sfd.RestoreDirectory = True
 				If sfd.ShowDialog = Windows.Forms.DialogResult.OK Then
 					m_pw.ShowMessage(ProgressWindow.LockType.useSetRedraw)
-					adgw.FileName = sfd.FileName
-					bgw.RunWorkerAsync(adgw)
+					arg.FileName = sfd.FileName
+					bgw.RunWorkerAsync(arg)
 				End If
 			End If
 		End If
@@ -624,7 +624,7 @@ Partial Public Class frmDataView
 	Private WithEvents bgw As New BackgroundWorker
 
 	''' <summary>
-	''' A structure, so each RunWorkerAsync call gets its own copy of adgw.
+	''' A structure, so each RunWorkerAsync call gets its own copy of arg.
 	''' </summary>
 	Private Structure bgwArg
 		Public Type As String			'"TEXT","CSV","BOOK","SHEET"
