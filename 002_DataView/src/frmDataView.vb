@@ -479,12 +479,11 @@ Partial Public Class frmDataView
 	Private Function AddHeader(ByVal fn As String) As Boolean
 		'インターロップで低速だが綺麗に見た目の操作を行う
 
-		Dim border, borders, cells, cell, region, cols, row, book, books, sheet, sn, sheets, excel As Object
+		Dim border, borders, cells, cell, region, cols, row, book, books, sheet, sheets, excel As Object
 		excel = Nothing
 		books = Nothing
 		book = Nothing
 		sheets = Nothing
-		sn = Nothing
 		sheet = Nothing
 		cells = Nothing
 		cell = Nothing
@@ -522,8 +521,8 @@ Partial Public Class frmDataView
 			RCO(row)
 			RCO(cell)
 			'ヘッダ
-			For ind = (1) To (C1FlexGrid1.Cols.Count - 1)
-				cell = cells(1, (ind))
+			For ind = 1 To C1FlexGrid1.Cols.Count - 1
+				cell = cells(1, ind)
 				cell.Value = C1FlexGrid1.Cols(ind).Caption
 				RCO(cell)
 			Next
@@ -573,7 +572,6 @@ Partial Public Class frmDataView
 			RCO(border)
 			RCO(region)
 			RCO(sheet)
-			RCO(sn)
 			RCO(sheets)
 			RCO(book)
 			RCO(books)
