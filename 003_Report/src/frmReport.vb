@@ -192,11 +192,11 @@ Public Class frmReport
                     End If
 
                     ' ボタンのチェック状態をチェックする
-                    If object_type = 2 Then
+                    If object_type = typeN.Table Then
                         ' Type 2 goes with the table button, 3 with the query button, and every
                         ' other type with the synonym button.
                         If Not FilterChecked(tsb_Table) Then Continue For
-                    ElseIf object_type = 3 Then
+                    ElseIf object_type = typeN.View Then
                         If Not FilterChecked(tsb_Query) Then Continue For
                     Else
                         If Not FilterChecked(tsb_Synonym) Then Continue For
@@ -409,9 +409,9 @@ Public Class frmReport
 
             ' PostgreSQL objects of type 3, and DB2 objects of types 3 and 4, are listed as not
             ' output rather than sent to DescribeTable.
-            If isRdbmsPostgreSql() AndAlso objInfo.Type = 3 Then
+            If isRdbmsPostgreSql() AndAlso objInfo.Type = typeN.View Then
                 errstr = errstr + vbCrLf + objInfo.Object
-            ElseIf isRdbmsDB2() AndAlso (objInfo.Type = 3 Or objInfo.Type = 4) Then
+            ElseIf isRdbmsDB2() AndAlso (objInfo.Type = typeN.View Or objInfo.Type = typeN.Synonym) Then
                 errstr = errstr + vbCrLf + objInfo.Object
             Else
                 msg = excel.DescribeTable(tempFileName, objInfo)
