@@ -321,7 +321,7 @@ Public Class frmReport
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function SingleButNotChecked() As Boolean
+    Private Function NoneChecked() As Boolean
         ' Returns True after the error message when nothing is ticked, so callers just return.
         If ListView1.CheckedItems.Count = 0 Then
             ErrMsg(My.Resources.ErrNotChecked)
@@ -332,7 +332,7 @@ Public Class frmReport
     End Function
 
     Private Sub tsb_Description_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsb_Description.Click
-        If SingleButNotChecked() Then Return
+        If NoneChecked() Then Return
 
         Dim sfd As New SaveFileDialog
         ' Structure output always uses .xls and Excel version 9, whatever version is installed.
@@ -450,7 +450,7 @@ Public Class frmReport
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub tsb_Export_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsb_Export.Click
-        If SingleButNotChecked() Then Return
+        If NoneChecked() Then Return
 
         Dim sfd As New SaveFileDialog
         Dim excelVer As Integer = GetExcelVersion()
