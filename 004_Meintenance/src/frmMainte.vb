@@ -106,7 +106,7 @@ Public Class frmMainte
         Me.tsb_Compile.Enabled = True
     End Sub
 
-    Private Sub frmAddRemove_FormClosing(ByVal sender As Object, _
+    Private Sub frmMainte_FormClosing(ByVal sender As Object, _
                                          ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         SaveToolStripFloatingToolbarPosition(m_usr, _
