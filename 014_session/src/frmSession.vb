@@ -69,7 +69,7 @@ Public Class frmSession
             C1FlexGrid1.Cols("ELAPSED").TextAlign = TextAlignEnum.RightCenter
             C1FlexGrid1.AutoSizeCols()
         Else
-            ErrMsg(My.Resources.ErrorError)
+            ErrMsg(My.Resources.ErrorSessionInfo)
             Me.Close()
         End If
     End Sub

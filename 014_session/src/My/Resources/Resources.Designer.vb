@@ -49,9 +49,9 @@ Namespace My.Resources
         '''<summary>
         '''  「セッション情報の取得でエラーが発生しました。」に類似したローカライズされた文字列を検索します。
         '''</summary>
-        Friend ReadOnly Property ErrorError() As String
+        Friend ReadOnly Property ErrorSessionInfo() As String
             Get
-                Return ResourceManager.GetString("ErrorError", resourceCulture)
+                Return ResourceManager.GetString("ErrorSessionInfo", resourceCulture)
             End Get
         End Property
 
