@@ -9,7 +9,7 @@ Public Class FrmLogin
 
         Dim frmMain As New frmDBR
 
-        Dim oDataSet As XDocument
+        Dim oUserDoc As XDocument
 
         ' このタイミングで展開し、各操作で使用する
         's  ログインアカウント設定
@@ -25,18 +25,18 @@ Public Class FrmLogin
 
         's  暗号化したものを複合化できた暁には
         's　システムには存在するかもしれないが、DBにはない場合
-        oDataSet = DecodeUsrFile(GetUserFileName(m_LoginUser), m_LoginPass)
+        oUserDoc = DecodeUsrFile(GetUserFileName(m_LoginUser), m_LoginPass)
         ' A Nothing result counts as a failed login, and no settings are read.
-        If oDataSet Is Nothing Then
+        If oUserDoc Is Nothing Then
             ErrMsg(My.Resources.LoginError)
             Exit Sub
         End If
         's  DBRコンフィグアクセス用のパスワードを取得
-        m_ConfigPass = oDataSet.Element("user").Element("login").Element("config").Value
+        m_ConfigPass = oUserDoc.Element("user").Element("login").Element("config").Value
         CommonModules.m_ConfigPass = m_ConfigPass
 
         's  管理者フラグ取得
-        m_isAdmin = CDbl(oDataSet.Element("user").Element("login").Element("management").Value) <> 0
+        m_isAdmin = CDbl(oUserDoc.Element("user").Element("login").Element("management").Value) <> 0
 
         Dim argLst As New System.Collections.ArrayList()
         Dim ip As IPlugin = LoadPlugin("Security.dll", Nothing)
