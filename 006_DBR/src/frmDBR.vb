@@ -8,7 +8,7 @@ Public Class frmDBR
     Private _datatable As System.Data.DataTable
     Dim plugins() As plugin.IPlugin
     Dim m_ObjectInfo As ObjectInfo
-    Dim m_p As dbr_Common.ProgressWindow
+    Dim m_Progress As dbr_Common.ProgressWindow
 
     Public ReadOnly Property MainForm() As System.Windows.Forms.Form Implements plugin.IPluginHost.MainForm
         Get
@@ -183,7 +183,7 @@ Public Class frmDBR
         ToolWindow.Renderer = CustomRenderer
 
         ' プログレスウィンドウ
-        m_p = New dbr_Common.ProgressWindow(Me)
+        m_Progress = New dbr_Common.ProgressWindow(Me)
 
         ' SQL編集制限の反映
         If isEditionFree() Or isEditionUnknown() Then
@@ -497,7 +497,7 @@ Public Class frmDBR
         Me.Refresh()
 
         ' The progress window stays up until OdbcNotify hides it.
-        m_p.ShowMessage(ProgressWindow.LockType.useSetRedraw)
+        m_Progress.ShowMessage(ProgressWindow.LockType.useSetRedraw)
 
         m_ObjectInfo = oi
 
@@ -520,7 +520,7 @@ Public Class frmDBR
 
         RemoveHandler m_plugins.Item("OdbcInfo").Notify, AddressOf OdbcNotify
 
-        m_p.HideMessage()
+        m_Progress.HideMessage()
 
         ' On success the DataView is opened with the object saved before the check started.
         If para Is Nothing OrElse para.Count = 0 Then
