@@ -1,7 +1,7 @@
 Public Class ProgressForm
 
 
-    Friend BaseClass As ProgressPlugin
+    Friend OwnerPlugin As ProgressPlugin
 
     ''' <summary>
     ''' Stops the worker loop so it does not outlive the form.

@@ -106,7 +106,7 @@ Public Class ProgressPlugin
         If para IsNot Nothing Then m_message = para(0)
 
         _mainForm = New ProgressForm
-        _mainForm.BaseClass = Me
+        _mainForm.OwnerPlugin = Me
         Return 123
     End Function
 
