@@ -1368,11 +1368,11 @@ Public Class clsOdbc
         Dim type As Integer
         Dim meta As Object()
         Dim row As Integer
-        Dim size As Integer
+        Dim seconds As Integer
         Dim len1 As Object
         Dim len2 As Object
         Dim keyseq As String
-        Dim kagan As Integer
+        Dim keyRow As Integer
         Dim cmt As String
         Dim col_position As Object
         Dim rowV As DataRow
@@ -1458,8 +1458,8 @@ Public Class clsOdbc
 
                         'セッション情報の取得
                         For row = 0 To .Rows.Count - 1
-                            size = CInt(.Rows(row).Item("TIME").ToString)
-                            Dim ts As New TimeSpan(0, 0, size)
+                            seconds = CInt(.Rows(row).Item("TIME").ToString)
+                            Dim ts As New TimeSpan(0, 0, seconds)
                             .Rows(row).SetField(Of String)("ELAPSED", TimeSpanFormat(ts))
                         Next
                         '不要な項目の削除
@@ -1561,9 +1561,9 @@ Public Class clsOdbc
                         End If
 
                         col_position = DBNull.Value
-                        For kagan = 0 To dtKey.Rows.Count - 1
-                            If dtKey.Rows(kagan).Item("COLUMN_NAME").ToString = dt.Rows(row).Item("COLUMN_NAME").ToString Then
-                                col_position = dtKey.Rows(kagan).Item("KEY_SEQ")
+                        For keyRow = 0 To dtKey.Rows.Count - 1
+                            If dtKey.Rows(keyRow).Item("COLUMN_NAME").ToString = dt.Rows(row).Item("COLUMN_NAME").ToString Then
+                                col_position = dtKey.Rows(keyRow).Item("KEY_SEQ")
                             End If
                         Next
                         rowV = dt.Rows(row)
