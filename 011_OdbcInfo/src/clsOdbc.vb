@@ -203,7 +203,7 @@ Public Class clsOdbc
 
     End Function
 
-    Private Sub Connect(Optional tot As Integer = -1)
+    Private Sub Connect(Optional timeout As Integer = -1)
         Dim Xml As Xml.Linq.XDocument
         Dim xResult As Xml.Linq.XElement
         Dim xUser As Xml.Linq.XElement
@@ -1338,7 +1338,7 @@ Public Class clsOdbc
     ''' </summary>
     ''' <returns>実行結果のデータテーブル</returns>
     ''' <remarks></remarks>
-    Private Function ExecuteSql(Optional SQL As String = "", Optional tot As Integer = -1) As Data.DataTable
+    Private Function ExecuteSql(Optional SQL As String = "", Optional timeout As Integer = -1) As Data.DataTable
         Dim dt As New Data.DataTable
         Dim da As Odbc.OdbcDataAdapter = Nothing
         Dim cmd As Odbc.OdbcCommand = Nothing
@@ -1346,8 +1346,8 @@ Public Class clsOdbc
         Try
             If SQL = "" Then SQL = _sql
             cmd = New Odbc.OdbcCommand(SQL, _con)
-            If tot > -1 Then
-                cmd.CommandTimeout = tot
+            If timeout > -1 Then
+                cmd.CommandTimeout = timeout
             End If
             da = New Odbc.OdbcDataAdapter(cmd)
             da.Fill(dt)
