@@ -32,7 +32,7 @@ Public Class clsOdbc
     Private m_SqlType As String
     Private m_DBuser As String
     Private m_Notify As Integer
-    Private m_tec As Integer
+    Private m_ReturnCode As Integer
     Private m_ex As Exception
     Private m_worker As New System.ComponentModel.BackgroundWorker()
 
@@ -183,7 +183,7 @@ Public Class clsOdbc
 
             '結果を返す
             ParameterList.Item(0) = m_ex     'Exceptionを返す
-            Return m_tec
+            Return m_ReturnCode
         End If
 
         '別スレッドでSQLを実行する(非同期処理)
@@ -1379,7 +1379,7 @@ Public Class clsOdbc
         Dim dtResult As DataTable
 
         type = CInt(m_SqlType)
-        m_tec = -1
+        m_ReturnCode = -1
 
         Dim para As New ArrayList
 
@@ -1751,10 +1751,10 @@ Public Class clsOdbc
 
         If m_Notify = 0 Then
             If e.Result Is Nothing Then
-                m_tec = 0
+                m_ReturnCode = 0
                 m_ex = Nothing
             Else
-                m_tec = -1
+                m_ReturnCode = -1
                 m_ex = CType(e.Result, Exception)
             End If
         End If
