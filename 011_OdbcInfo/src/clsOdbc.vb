@@ -325,7 +325,7 @@ Public Class clsOdbc
                         '改行入り　指定
                         sql.Append(",(SELECT COUNT(*) FROM (" & vbCrLf & "{0}" & vbCrLf & ")) AS COUNT", sr.ReadToEnd)
                     Finally
-                        If sr IsNot Nothing Then DirectCast(sr, IDisposable).Dispose()
+                        If sr IsNot Nothing Then sr.Dispose()
                     End Try
                     sql.Append("FROM DUAL")
                 Else
@@ -588,7 +588,7 @@ Public Class clsOdbc
                         '改行入り　指定
                         sql.Append(",(SELECT COUNT(*) FROM (" & vbCrLf & "{0}" & vbCrLf & ") AS DUMMY ) AS COUNT", sr.ReadToEnd)
                     Finally
-                        If sr IsNot Nothing Then DirectCast(sr, IDisposable).Dispose()
+                        If sr IsNot Nothing Then sr.Dispose()
                     End Try
                 Else
                     If ssVersion() = 8 Then
@@ -800,7 +800,7 @@ Public Class clsOdbc
                         '改行入り　指定
                         sql.Append(",(SELECT COUNT(*) FROM (" & vbCrLf & "{0}" & vbCrLf & ") AS DUMMY ) AS COUNT", sr.ReadToEnd)
                     Finally
-                        If sr IsNot Nothing Then DirectCast(sr, IDisposable).Dispose()
+                        If sr IsNot Nothing Then sr.Dispose()
                     End Try
                 Else
                     sql.Append("SELECT")
@@ -945,7 +945,7 @@ Public Class clsOdbc
                         '改行入り　指定
                         sql.Append(",(SELECT COUNT(*) FROM (" & vbCrLf & "{0}" & vbCrLf & ") AS DUMMY ) AS COUNT", sr.ReadToEnd)
                     Finally
-                        If sr IsNot Nothing Then DirectCast(sr, IDisposable).Dispose()
+                        If sr IsNot Nothing Then sr.Dispose()
                     End Try
                 Else
                     sql.Append("SELECT ")
@@ -1153,7 +1153,7 @@ Public Class clsOdbc
                         '改行入り　指定
                         sql.Append(",(SELECT COUNT(*) FROM (" & vbCrLf & "{0}" & vbCrLf & ")) AS COUNT", sr.ReadToEnd)
                     Finally
-                        If sr IsNot Nothing Then DirectCast(sr, IDisposable).Dispose()
+                        If sr IsNot Nothing Then sr.Dispose()
                     End Try
                     sql.Append("FROM SYSIBM.SYSDUMMY1")
                 Else
