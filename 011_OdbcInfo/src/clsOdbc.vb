@@ -1381,8 +1381,6 @@ Public Class clsOdbc
         type = CInt(m_SqlType)
         m_ReturnCode = -1
 
-        Dim para As New ArrayList
-
         Try
             Call Me.Connect()
             While (1 = 1)
