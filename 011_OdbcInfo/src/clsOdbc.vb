@@ -256,15 +256,15 @@ Public Class clsOdbc
 
         _sql = ""
         If isRdbmsOracle() Then
-            _sql = CreateSQL_Oracle(CInt(type), objname, objtype = "5")
+            _sql = CreateSQL_Oracle(CInt(type), objname, objtype = CStr(ObjectInfo.ObjectType.Script))
         ElseIf isRdbmsSqlServer() Then
-            _sql = CreateSQL_SQLServer(CInt(type), objname, objtype = "5")
+            _sql = CreateSQL_SQLServer(CInt(type), objname, objtype = CStr(ObjectInfo.ObjectType.Script))
         ElseIf isRdbmsMySql() Then
-            _sql = CreateSQL_MySQL(CInt(type), objname, objtype = "5")
+            _sql = CreateSQL_MySQL(CInt(type), objname, objtype = CStr(ObjectInfo.ObjectType.Script))
         ElseIf isRdbmsPostgreSql() Then
-            _sql = CreateSQL_PostgreSQL(CInt(type), objname, objtype = "5")
+            _sql = CreateSQL_PostgreSQL(CInt(type), objname, objtype = CStr(ObjectInfo.ObjectType.Script))
         ElseIf isRdbmsDB2() Then
-            _sql = CreateSQL_DB2(CInt(type), objname, objtype = "5")
+            _sql = CreateSQL_DB2(CInt(type), objname, objtype = CStr(ObjectInfo.ObjectType.Script))
         Else
             ErrMsg(My.Resources.NotSupprted)
             Exit Sub
