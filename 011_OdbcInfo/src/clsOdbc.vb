@@ -416,7 +416,7 @@ Public Class clsOdbc
                 sql.Append("FROM V$SESSION")
                 sql.Append("ORDER BY LOGON_TIME DESC")
 
-            Case 9
+            Case CInt(ObjectInfo.SubObjectType.ObjectComment)
                 sql.Append("SELECT")
                 sql.Append("      T.TABLE_NAME,")
                 sql.Append("      T.COLUMN_NAME,")
@@ -673,7 +673,7 @@ Public Class clsOdbc
                 sql.Append("FROM MASTER.DBO.SYSPROCESSES P")
                 sql.Append("ORDER BY P.LOGIN_TIME DESC")
 
-            Case 9
+            Case CInt(ObjectInfo.SubObjectType.ObjectComment)
                 sql.Append("SELECT")
                 sql.Append("      ' '  TABLE_NAME,")
                 sql.Append("      ' '  COLUMN_NAME,")
@@ -845,7 +845,7 @@ Public Class clsOdbc
                 sql.Append("FROM INFORMATION_SCHEMA.PROCESSLIST")
                 sql.Append("ORDER BY TIME ASC")
 
-            Case 9
+            Case CInt(ObjectInfo.SubObjectType.ObjectComment)
                 sql.Append("SELECT")
                 sql.Append("     C.TABLE_NAME")
                 sql.Append("    ,C.COLUMN_NAME")
@@ -1000,7 +1000,7 @@ Public Class clsOdbc
                 sql.Append("FROM PG_STAT_ACTIVITY")
                 sql.Append("ORDER BY BACKEND_START ASC")
 
-            Case 9
+            Case CInt(ObjectInfo.SubObjectType.ObjectComment)
                 sql.Append("SELECT")
                 sql.Append("  SUT.RELNAME                  AS TABLE_NAME,")
                 sql.Append("  ATT.ATTNAME                  AS COLUMN_NAME,")
@@ -1233,7 +1233,7 @@ Public Class clsOdbc
                 sql.Append("INNER JOIN TABLE(SNAP_GET_APPL_INFO_V95(CAST(NULL AS VARCHAR(128)),-1)) B ON A.AGENT_ID=B.AGENT_ID")
                 sql.Append("ORDER BY CONN_COMPLETE_TIME DESC")
 
-            Case 9
+            Case CInt(ObjectInfo.SubObjectType.ObjectComment)
                 sql.Append("SELECT ")
                 sql.Append(" TABNAME TABLE_NAME")
                 sql.Append(",COLNAME COLUMN_NAME")
@@ -1320,7 +1320,7 @@ Public Class clsOdbc
             Case 4
             Case 5
             Case 8
-            Case 9
+            Case CInt(ObjectInfo.SubObjectType.ObjectComment)
             Case 10
             Case 11
             Case 20
@@ -1491,7 +1491,7 @@ Public Class clsOdbc
             End If
 
             '***** カラム情報 *****
-            If m_SqlType = 9 Then
+            If m_SqlType = CInt(ObjectInfo.SubObjectType.ObjectComment) Then
 
                 '***** Oracleの場合 *****
                 If isRdbmsOracle() Then
