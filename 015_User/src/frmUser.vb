@@ -692,7 +692,6 @@ Public Class frmUser
     Private Sub ImageRoad()
 
         Dim tempImageList As New ImageList '利用ユーザー一覧でTreeviewで使用しているﾘｽﾄ
-        Dim tenpImageList2 As New ImageList
         Dim tempBmp As Bitmap
 
         tempBmp = New Bitmap(My.Resources.img_16x16_group)
