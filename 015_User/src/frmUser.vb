@@ -723,7 +723,7 @@ Public Class frmUser
 
         m_USFs.Add(m_LoginUser, USF)
 
-        If CStr(GetLoginInfo(USF, "management")) = "-1" Then
+        If GetLoginInfo(USF, "management") = "-1" Then
 
             For Each Account In USF.Element("user").Element("PassList").Elements("Account")
 
