@@ -178,15 +178,15 @@ Public Class frmMenu
     End Sub
 
     Private Sub SetupImageList()
-        Dim i32 As New System.Windows.Forms.ImageList
-        Dim i16 As New System.Windows.Forms.ImageList
-        Dim i16u As New System.Windows.Forms.ImageList
+        Dim treeImages As New System.Windows.Forms.ImageList
+        Dim smallImages As New System.Windows.Forms.ImageList
+        Dim largeImages As New System.Windows.Forms.ImageList
 
-        i32.ImageSize = New Size(16, 16)
-        i16.ImageSize = New Size(16, 16)
-        ' i32 and i16 hold 16x16 images for the tree and the small list icons; i16u holds the
-        ' 32x32 images for LargeIcon view.
-        i16u.ImageSize = New Size(32, 32)
+        treeImages.ImageSize = New Size(16, 16)
+        smallImages.ImageSize = New Size(16, 16)
+        ' treeImages and smallImages hold 16x16 images for the tree and the small list icons;
+        ' largeImages holds the 32x32 images for LargeIcon view.
+        largeImages.ImageSize = New Size(32, 32)
 
         Dim imgType As String()
         ' This order must match the image indexes returned by typeS2N and the fixed indexes 0
@@ -194,26 +194,26 @@ Public Class frmMenu
         imgType = {"Usergroup", "User", "Table", "View", "Synonym", "Script"}
 
         For Each tn As String In imgType
-            i32.Images.Add(My.Resources.ResourceManager.GetObject("img_16x16_" & tn))
-            i16.Images.Add(My.Resources.ResourceManager.GetObject("img_16x16_" & tn))
-            i16u.Images.Add(My.Resources.ResourceManager.GetObject("img_32x32_" & tn))
+            treeImages.Images.Add(My.Resources.ResourceManager.GetObject("img_16x16_" & tn))
+            smallImages.Images.Add(My.Resources.ResourceManager.GetObject("img_16x16_" & tn))
+            largeImages.Images.Add(My.Resources.ResourceManager.GetObject("img_32x32_" & tn))
         Next
 
         ' With the six types above the offset is 6, so Table at index 2 has its dimmed image
         ' at 8.
-        m_UsuiOffset = i32.Images.Count
+        m_UsuiOffset = treeImages.Images.Count
 
         ' Appends a dimmed copy of each base image so that cut items can be drawn faded by
         ' shifting their index.
         For ix As Integer = 0 To m_UsuiOffset - 1
-            i32.Images.Add(makeUsuiImage(i32.Images(ix), Me.TreeView1.BackColor, 60))
-            i16.Images.Add(makeUsuiImage(i16.Images(ix), Me.ListView1.BackColor, 60))
-            i16u.Images.Add(makeUsuiImage(i16u.Images(ix), Me.ListView1.BackColor, 60))
+            treeImages.Images.Add(makeUsuiImage(treeImages.Images(ix), Me.TreeView1.BackColor, 60))
+            smallImages.Images.Add(makeUsuiImage(smallImages.Images(ix), Me.ListView1.BackColor, 60))
+            largeImages.Images.Add(makeUsuiImage(largeImages.Images(ix), Me.ListView1.BackColor, 60))
         Next
 
-        TreeView1.ImageList = i32
-        ListView1.SmallImageList = i16
-        ListView1.LargeImageList = i16u
+        TreeView1.ImageList = treeImages
+        ListView1.SmallImageList = smallImages
+        ListView1.LargeImageList = largeImages
 
     End Sub
 
