@@ -385,14 +385,14 @@ Public Class frmMenu
     ''' </summary>
     Private Sub AddList(ByVal pEle As XElement)
         Dim pType As String
-        Dim pFolderName As String
+        Dim pName As String
         Dim pObjectName As String
         Dim pInfo As String
         Dim pKeyword As String
 
         pType = pEle.Element("type").Value
         pObjectName = pEle.Element("object").Value
-        pFolderName = pEle.Element("name").Value
+        pName = pEle.Element("name").Value
         pInfo = pEle.Element("info").Value
         pKeyword = Me.ToolSt_Txt_Search.Text
 
@@ -406,7 +406,7 @@ Public Class frmMenu
             ' do nothing
         ElseIf pKeyword <> "" AndAlso Me.ToolSt_Btn_Search.Checked _
                 AndAlso pObjectName.IndexOf(pKeyword, System.StringComparison.CurrentCultureIgnoreCase) < 0 _
-                AndAlso pFolderName.IndexOf(pKeyword, System.StringComparison.CurrentCultureIgnoreCase) < 0 _
+                AndAlso pName.IndexOf(pKeyword, System.StringComparison.CurrentCultureIgnoreCase) < 0 _
                 AndAlso pInfo.IndexOf(pKeyword, System.StringComparison.CurrentCultureIgnoreCase) < 0 Then
             ' do nothing
         ElseIf (pType = "TABLE" AndAlso (isFilterAllOff() OrElse Me.ToolSt_Btn_TableFilter.Checked)) _
@@ -416,7 +416,7 @@ Public Class frmMenu
             ' Rename, copy and delete all identify entries by object name, so each object
             ' appears only once.
             If Not Me.ListView1.Items.ContainsKey(pObjectName) Then
-                With Me.ListView1.Items.Add(pObjectName, pFolderName, CommonModules.typeS2N(pType))
+                With Me.ListView1.Items.Add(pObjectName, pName, CommonModules.typeS2N(pType))
                     .SubItems.Add(pObjectName)
                     .SubItems.Add(CommonModules.typeN2K(CommonModules.typeS2N(pType)))
                     .SubItems.Add(pInfo)
@@ -932,7 +932,7 @@ Public Class frmMenu
 
     End Sub
 
-    Private Sub ToolSt_Btn_AddOrRemove_Click(ByVal sender As Object, ByVal eee As System.EventArgs) Handles ToolSt_Btn_AddOrRemove.Click
+    Private Sub ToolSt_Btn_AddOrRemove_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolSt_Btn_AddOrRemove.Click
         Dim AddRemoveForm As New frmAddRemove(m_LoginUser, m_LoginPass, m_ConfigPass, Me)
         Dim result As System.Windows.Forms.DialogResult = AddRemoveForm.ShowDialog(Me)
 
