@@ -299,7 +299,7 @@ Public Class frmAddRemove
         Me.Cursor = Cursors.WaitCursor
 
         Dim nobj As String
-        Dim objtype As String
+        Dim tcreated As String
         Dim tupdated As String
         Dim objcomment As String
         Dim tstate As String
@@ -332,7 +332,7 @@ Public Class frmAddRemove
                 nobj = itm.Text
                 addflg = typeS2N(itm.SubItems(1).Text)
                 tstate = itm.SubItems(2).Text
-                objtype = itm.SubItems(3).Text
+                tcreated = itm.SubItems(3).Text
                 tupdated = itm.SubItems(4).Text
                 objcomment = itm.SubItems(5).Text
                 regflg = itm.StateImageIndex
@@ -372,7 +372,7 @@ Public Class frmAddRemove
                 With .Items.Add(nobj, nobj, addflg)
                     .SubItems.Add(typeN2K(addflg))
                     .SubItems.Add(tstate)
-                    .SubItems.Add(objtype)
+                    .SubItems.Add(tcreated)
                     .SubItems.Add(tupdated)
                     .SubItems.Add(objcomment)
                     .StateImageIndex = regflg
