@@ -137,7 +137,7 @@ Public Class frmAddRemove
         tl_ImageList.ImageSize = New Size(32, 32)
         Dim objlist() As String = _
         {"Usergroup", "User", "Table", "View", "Synonym", "Script"}
-        ' Image order fixes the indices. addflg is used as the image index, and the type filter
+        ' Image order fixes the indices. typeNo is used as the image index, and the type filter
         ' treats 2 as table, 3 as query, 4 as synonym and 5 as script, so this order must stay in
         ' step.
         For Each obj As String In objlist
@@ -224,7 +224,7 @@ Public Class frmAddRemove
         Dim lv As ListView = Me.ListViewX
         Dim nobj As String
         Dim objcomment As String
-        Dim addflg As Integer
+        Dim typeNo As Integer
         Dim regflg As Integer
         Dim chkflg As Integer
         With lv
@@ -247,7 +247,7 @@ Public Class frmAddRemove
             For i As Integer = 0 To _dt.Rows.Count - 1
                 ' Keeps the form repainting during long loads.
                 Application.DoEvents()
-                addflg = typeS2N(_dt.Rows(i).Item(1).ToString())
+                typeNo = typeS2N(_dt.Rows(i).Item(1).ToString())
                 nobj = _dt.Rows(i).Item(0).ToString()
                 objcomment = ""
                 ' The comment comes from the parent list's item with the same name, else column 5,
@@ -265,8 +265,8 @@ Public Class frmAddRemove
                 regflg = RegisteredCond(nobj)
                 ' Items are keyed by name so ListViewX.Items(itm.Text) finds the mirror of a
                 ' ListView1 item.
-                With .Items.Add(nobj, nobj, addflg)
-                    .SubItems.Add(typeN2K(addflg))
+                With .Items.Add(nobj, nobj, typeNo)
+                    .SubItems.Add(typeN2K(typeNo))
                     .SubItems.Add(_dt.Rows(i).Item(2).ToString())
                     .SubItems.Add(_dt.Rows(i).Item(3).ToString())
                     .SubItems.Add(_dt.Rows(i).Item(4).ToString())
@@ -303,7 +303,7 @@ Public Class frmAddRemove
         Dim tupdated As String
         Dim objcomment As String
         Dim tstate As String
-        Dim addflg As Integer
+        Dim typeNo As Integer
         Dim regflg As Integer
         Dim filter As String
 
@@ -330,7 +330,7 @@ Public Class frmAddRemove
             For Each itm As ListViewItem In ListViewX.Items
                 Application.DoEvents()
                 nobj = itm.Text
-                addflg = typeS2N(itm.SubItems(1).Text)
+                typeNo = typeS2N(itm.SubItems(1).Text)
                 tstate = itm.SubItems(2).Text
                 tcreated = itm.SubItems(3).Text
                 tupdated = itm.SubItems(4).Text
@@ -351,12 +351,12 @@ Public Class frmAddRemove
                     End If
                 End If
 
-                ' If no type button is checked, all four types pass. Any other addflg is never
+                ' If no type button is checked, all four types pass. Any other typeNo is never
                 ' shown.
-                If addflg = 2 AndAlso FilterChecked(tsb_FilterTable) Then
-                ElseIf addflg = 3 AndAlso FilterChecked(tsb_FilterQuery) Then
-                ElseIf addflg = 4 AndAlso FilterChecked(tsb_FilterSynonym) Then
-                ElseIf addflg = 5 AndAlso FilterChecked(tsb_FilterScript) Then
+                If typeNo = typeN.Table AndAlso FilterChecked(tsb_FilterTable) Then
+                ElseIf typeNo = typeN.View AndAlso FilterChecked(tsb_FilterQuery) Then
+                ElseIf typeNo = typeN.Synonym AndAlso FilterChecked(tsb_FilterSynonym) Then
+                ElseIf typeNo = 5 AndAlso FilterChecked(tsb_FilterScript) Then
                 Else : Continue For
                 End If
 
@@ -369,8 +369,8 @@ Public Class frmAddRemove
                     Continue For
                 End If
 
-                With .Items.Add(nobj, nobj, addflg)
-                    .SubItems.Add(typeN2K(addflg))
+                With .Items.Add(nobj, nobj, typeNo)
+                    .SubItems.Add(typeN2K(typeNo))
                     .SubItems.Add(tstate)
                     .SubItems.Add(tcreated)
                     .SubItems.Add(tupdated)
