@@ -685,7 +685,7 @@ Public Class frmEditAccept
 
     Private Sub tsb_SelectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsb_SelectAll.Click, tsb_DeselectAll.Click
         ' Shared by both buttons, so the sender decides between selecting and clearing.
-        Dim f As Boolean = CBool(sender Is tsb_SelectAll)
+        Dim f As Boolean = sender Is tsb_SelectAll
 
         For Each lv As ListViewItem In ListView1.Items
             lv.Selected = f
@@ -695,19 +695,19 @@ Public Class frmEditAccept
     Private Sub tsb_View_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsb_ViewDetail.Click, tsb_ViewIcon.Click, tsb_ViewList.Click
         ' CheckOnClick may have just unchecked the clicked button, so each branch sets all three
         ' again and one view always stays checked.
-        If CBool(sender Is tsb_ViewDetail) Then
+        If sender Is tsb_ViewDetail Then
             ListView1.View = View.Details
             tsb_ViewDetail.Checked = True
             tsb_ViewIcon.Checked = False
             tsb_ViewList.Checked = False
         End If
-        If CBool(sender Is tsb_ViewIcon) Then
+        If sender Is tsb_ViewIcon Then
             ListView1.View = View.LargeIcon
             tsb_ViewDetail.Checked = False
             tsb_ViewIcon.Checked = True
             tsb_ViewList.Checked = False
         End If
-        If CBool(sender Is tsb_ViewList) Then
+        If sender Is tsb_ViewList Then
             ListView1.View = View.List
             tsb_ViewDetail.Checked = False
             tsb_ViewIcon.Checked = False
