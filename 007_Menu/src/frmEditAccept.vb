@@ -173,7 +173,7 @@ Public Class frmEditAccept
         Dim xdTree As XDocument = m_Parent.m_usr
         Dim nodeTree As TreeNode
         Dim xdchild As XDocument
-        Dim nodeRoot As TreeNode
+        Dim nodeUser As TreeNode
 
         Dim xe As XElement
         Dim UserName As String
@@ -209,13 +209,13 @@ Public Class frmEditAccept
         If Not m_Parent.TreeView1.SelectedNode.Parent Is Nothing Then
             ' The parent's selected node Tag must be an XDocument. Its "account" must match a
             ' child key here, and login users are keyed by account name.
-            nodeRoot = TreeView1.Nodes(0).Nodes(GetLoginInfo(m_Parent.TreeView1.SelectedNode.Tag, "account"))
-            nodeRoot.StateImageIndex = 1
+            nodeUser = TreeView1.Nodes(0).Nodes(GetLoginInfo(m_Parent.TreeView1.SelectedNode.Tag, "account"))
+            nodeUser.StateImageIndex = 1
             ' One user is checked and the others are not, so the root starts in the mixed state 2.
             TreeView1.Nodes(0).StateImageIndex = 2
             ' Setting SelectedNode raises AfterSelect, which fills the list through MakeListView.
             ' That call also hides the progress message shown in frmEditAccept_Load.
-            TreeView1.SelectedNode = nodeRoot
+            TreeView1.SelectedNode = nodeUser
         Else
             TreeView1.Nodes(0).StateImageIndex = 1
 
@@ -542,15 +542,15 @@ Public Class frmEditAccept
                     ' A child toggle sets the parent to the shared state when every sibling
                     ' agrees, otherwise to 2. For example, checking one of three unchecked users
                     ' leaves the root at 2.
-                    Dim Flag As Boolean = True
+                    Dim allSame As Boolean = True
                     For Each n As TreeNode In node.Parent.Nodes
                         If node.StateImageIndex <> n.StateImageIndex Then
-                            Flag = False
+                            allSame = False
                             Exit For
                         End If
                     Next
 
-                    If Flag Then
+                    If allSame Then
                         node.Parent.StateImageIndex = node.StateImageIndex
                     Else
                         node.Parent.StateImageIndex = 2
