@@ -311,9 +311,9 @@ Public Class frmEditAccept
             Case 0, 1
             Case Else
                 If FilterAllOff() OrElse _
-                    (tsb_FilterTable.Checked AndAlso iconIndex = 2) OrElse _
-                    (tsb_FilterQuery.Checked AndAlso iconIndex = 3) OrElse _
-                    (tsb_FilterSynonym.Checked AndAlso iconIndex = 4) Then
+                    (tsb_FilterTable.Checked AndAlso iconIndex = typeN.Table) OrElse _
+                    (tsb_FilterQuery.Checked AndAlso iconIndex = typeN.View) OrElse _
+                    (tsb_FilterSynonym.Checked AndAlso iconIndex = typeN.Synonym) Then
                     ' The search applies only while the search button is checked and the text is
                     ' not empty. A case-insensitive match in the name, object name or info keeps
                     ' the item.
