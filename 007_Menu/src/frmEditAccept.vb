@@ -292,17 +292,17 @@ Public Class frmEditAccept
 
     End Sub
 
-    Private Sub AddList(ByVal e As XElement)
+    Private Sub AddList(ByVal xe As XElement)
         Dim iconIndex As Integer
         Dim info As String
 
         Dim Name As String
         Dim RealName As String
 
-        Name = e.Element("name").Value
-        RealName = e.Element("object").Value
-        iconIndex = typeS2N(e.Element("type").Value)
-        info = e.Element("info").Value
+        Name = xe.Element("name").Value
+        RealName = xe.Element("object").Value
+        iconIndex = typeS2N(xe.Element("type").Value)
+        info = xe.Element("info").Value
 
         ' As image indexes in ImageName order, 0 and 1 are the group and user images and are never
         ' listed. 2, 3 and 4 are Table, View and Synonym, and the query filter matches 3. Any
@@ -371,7 +371,7 @@ Public Class frmEditAccept
         Dim ExpandMarkRect As Rectangle
         Dim g As Graphics
 
-        Dim EmSquareSize As SizeF
+        Dim TextSize As SizeF
 
         NodeRect = e.Node.Bounds
         ' BackRect starts left of the node text by the icon width, the state image width and 4
@@ -389,20 +389,20 @@ Public Class frmEditAccept
         FillBrush = New SolidBrush(Color.FromKnownColor(KnownColor.GrayText))
         EraseBrush = New SolidBrush(CType(sender, TreeView).BackColor)
         g = e.Graphics
-        EmSquareSize = g.MeasureString(e.Node.Text, e.Node.TreeView.Font)
+        TextSize = g.MeasureString(e.Node.Text, e.Node.TreeView.Font)
         TextRect = New Rectangle(BackRect.Left + 2 + 34, _
                                BackRect.Top + 2, _
-                               EmSquareSize.Width + 1, _
-                               EmSquareSize.Height + 2)
+                               TextSize.Width + 1, _
+                               TextSize.Height + 2)
 
         ButtonRect = New Rectangle(BackRect.Left + 0 + 34, _
                                BackRect.Top + 0, _
-                               EmSquareSize.Width + 2, _
-                               EmSquareSize.Height + 3)
+                               TextSize.Width + 2, _
+                               TextSize.Height + 3)
         FocusRect = New Rectangle(BackRect.Left + 0 + 34, _
                                BackRect.Top + 0, _
-                               EmSquareSize.Width + 2, _
-                               EmSquareSize.Height + 3)
+                               TextSize.Width + 2, _
+                               TextSize.Height + 3)
         TreeFont = e.Node.TreeView.Font
         FocusPen = New Pen(Color.FromKnownColor(KnownColor.WindowText))
         UnfocusPen = New Pen(Color.FromKnownColor(KnownColor.GrayText))
