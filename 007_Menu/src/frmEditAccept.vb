@@ -616,21 +616,21 @@ Public Class frmEditAccept
 
     Private Sub EditProperty()
         Dim fp As New frmProperty
-        Dim lv As ListViewItem
+        Dim li As ListViewItem
 
         If ListView1.SelectedItems.Count = 0 Then Exit Sub
 
         ' A single item edits its name and info. For several items only the info can change.
         If ListView1.SelectedItems.Count = 1 Then
-            lv = ListView1.SelectedItems(0)
-            fp.Text = lv.SubItems(1).Text & " のプロパティ"
-            fp.txt_Name.Text = lv.SubItems(0).Text
+            li = ListView1.SelectedItems(0)
+            fp.Text = li.SubItems(1).Text & " のプロパティ"
+            fp.txt_Name.Text = li.SubItems(0).Text
             fp.txt_Name.Enabled = True
-            fp.txt_Info.Text = lv.SubItems(3).Text
+            fp.txt_Info.Text = li.SubItems(3).Text
 
             If fp.ShowDialog = DialogResult.OK Then
-                lv.SubItems(0).Text = fp.txt_Name.Text
-                lv.SubItems(3).Text = fp.txt_Info.Text
+                li.SubItems(0).Text = fp.txt_Name.Text
+                li.SubItems(3).Text = fp.txt_Info.Text
             End If
         Else
             fp.Text = "複数オブジェクトのプロパティ"
@@ -640,16 +640,16 @@ Public Class frmEditAccept
             ' OK writes that text, blank included, to every selected item.
             fp.txt_Info.Text = ListView1.SelectedItems(0).SubItems(3).Text
 
-            For Each lv In ListView1.SelectedItems
-                If lv.SubItems(3).Text <> fp.txt_Info.Text Then
+            For Each li In ListView1.SelectedItems
+                If li.SubItems(3).Text <> fp.txt_Info.Text Then
                     fp.txt_Info.Text = ""
                     Exit For
                 End If
             Next
 
             If fp.ShowDialog = DialogResult.OK Then
-                For Each lv In ListView1.SelectedItems
-                    lv.SubItems(3).Text = fp.txt_Info.Text
+                For Each li In ListView1.SelectedItems
+                    li.SubItems(3).Text = fp.txt_Info.Text
                 Next
             End If
 
@@ -687,8 +687,8 @@ Public Class frmEditAccept
         ' Shared by both buttons, so the sender decides between selecting and clearing.
         Dim f As Boolean = sender Is tsb_SelectAll
 
-        For Each lv As ListViewItem In ListView1.Items
-            lv.Selected = f
+        For Each li As ListViewItem In ListView1.Items
+            li.Selected = f
         Next
     End Sub
 
