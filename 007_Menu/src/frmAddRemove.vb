@@ -190,7 +190,7 @@ Public Class frmAddRemove
         m_op.Run(para)
     End Sub
     Private Sub CreateListView2(ByRef para As ArrayList)
-        Dim val As String
+        Dim sqlFile As String
         Dim tmpRs() As Object
         Dim finfo As IO.FileInfo
 
@@ -206,12 +206,12 @@ Public Class frmAddRemove
         End If
 
         ' スクリプト一覧を取得
-        For Each val In System.IO.Directory.GetFiles(cScriptFilePath, "*.sql", System.IO.SearchOption.TopDirectoryOnly)
+        For Each sqlFile In System.IO.Directory.GetFiles(cScriptFilePath, "*.sql", System.IO.SearchOption.TopDirectoryOnly)
             ' The six columns are name, type, state, created, updated and comment, matching the
             ' plugin's rows. The type text is what typeS2N later turns into an image index.
             tmpRs = New Object(5) {}
-            finfo = New System.IO.FileInfo(val)
-            tmpRs(0) = IO.Path.GetFileName(val)
+            finfo = New System.IO.FileInfo(sqlFile)
+            tmpRs(0) = IO.Path.GetFileName(sqlFile)
             tmpRs(1) = "スクリプト"
             tmpRs(2) = "VALID"
             tmpRs(3) = finfo.CreationTime
