@@ -269,7 +269,7 @@ Public Class frmHome
                 t = i.Tag.o.type
                 ' Only tables, views, synonyms and scripts get counts. Root and folders are
                 ' skipped.
-                If t = 2 Or t = 3 Or t = 4 Or t = 5 Then
+                If t = ObjectInfo.ObjectType.Table Or t = ObjectInfo.ObjectType.View Or t = ObjectInfo.ObjectType.Synonym Or t = ObjectInfo.ObjectType.Script Then
                     m_objs.Add(i.Tag)
                 End If
             Next
@@ -830,7 +830,7 @@ Public Class frmHome
         Dim m As String = lv.SelectedItems(0).SubItems(0).Text
 
         'ユーザーの場合、フォルダの場合
-        If m_ni.o.Type = 0 Or m_ni.o.Type = 1 Then
+        If m_ni.o.Type = ObjectInfo.ObjectType.Root Or m_ni.o.Type = ObjectInfo.ObjectType.Folder Then
             'ユーザーの場合、フォルダの場合
             n = FindTreeNodeFromListItemTag(m_ni)
             TreeView1.SelectedNode = n
@@ -948,7 +948,7 @@ Public Class frmHome
             If lv.Visible Then
                 For Each li As ListViewItem In lv.Items
                     ' The user root item is never selected.
-                    If li.Tag.o.Type = 0 Then
+                    If li.Tag.o.Type = ObjectInfo.ObjectType.Root Then
                     Else
                         li.Selected = True
                     End If
@@ -1051,7 +1051,7 @@ Public Class frmHome
 
         tag.id = ID.Next
         tag.parent_id = CType(TreeView1.SelectedNode.Tag, tvNodeInfo).id
-        tag.o.Type = 1
+        tag.o.Type = ObjectInfo.ObjectType.Folder
         tag.o.Name = NewName
         m_Lvs.Add(cKey(tag.id), ListviewInitial())
         tag.lvKey = cKey(tag.id)
@@ -1258,8 +1258,8 @@ Public Class frmHome
             ' フォルダ名だったら！！親が同じだったら！！
             For Each li In m_Lvs(cKey(e.Node.Parent.Tag.id)).Items
                 t = li.Tag
-                If t.o.Type = 0 Or _
-                    (t.o.Type = 1 AndAlso li.Text = e.Node.Text) Then
+                If t.o.Type = ObjectInfo.ObjectType.Root Or _
+                    (t.o.Type = ObjectInfo.ObjectType.Folder AndAlso li.Text = e.Node.Text) Then
                     li.Text = nName
                     t.o.Name = nName
                     li.Tag = t
@@ -1285,7 +1285,7 @@ Public Class frmHome
         ' e.Item is the item's index.
         Dim li As ListViewItem = sender.items(e.Item)
         Dim t As tvNodeInfo = li.Tag
-        If t.o.Type = 0 Or t.o.Type = 1 Then
+        If t.o.Type = ObjectInfo.ObjectType.Root Or t.o.Type = ObjectInfo.ObjectType.Folder Then
             ' Folder renames go through the tree handler so tree and list stay in step. If the
             ' tree ends with another name, the list edit is cancelled.
             Dim n As TreeNode = FindTreeNodeFromListItemTag(li.Tag)
@@ -1340,7 +1340,7 @@ Public Class frmHome
                     Dim iType0 As Integer = 0   'ユーザー
                     Dim iType1 As Integer = 0   'フォルダ
                     For Each li As ListViewItem In lv.SelectedItems
-                        If (li.Tag.o.Type = 0 Or li.Tag.o.type = 1) Then
+                        If (li.Tag.o.Type = ObjectInfo.ObjectType.Root Or li.Tag.o.type = ObjectInfo.ObjectType.Folder) Then
                             iType0 = iType0 + 1
                         Else
                             iType1 = iType1 + 1
@@ -1408,14 +1408,14 @@ Public Class frmHome
 
     Private Sub DeleteByListView(ByVal li As ListViewItem, ByVal isSaerching As Boolean)
         Select Case li.Tag.o.type
-            Case 0  'ユーザー
+            Case ObjectInfo.ObjectType.Root  'ユーザー
                 ErrMsg(My.Resources.RootNotDelete)
                 Exit Sub
-            Case 1  'フォルダ
+            Case ObjectInfo.ObjectType.Folder  'フォルダ
                 ' DeleteByTreeView also removes the matching item from the parent list.
                 DeleteByTreeView(FindTreeNodeFromListItemTag(li.Tag))
                 li.Remove()
-            Case 2, 3, 4, 5
+            Case ObjectInfo.ObjectType.Table, ObjectInfo.ObjectType.View, ObjectInfo.ObjectType.Synonym, ObjectInfo.ObjectType.Script
                 If isSaerching Then
                     ' In the search list, Tag is the source list, so the source item is removed
                     ' as well.
@@ -1592,7 +1592,7 @@ Public Class frmHome
         ' Every clipboard item must be a ListViewItem here. Folders are checked first, so nothing
         ' is pasted if one fails.
         For Each li As ListViewItem In m_ClipBoardItems
-            If li.Tag.o.type = 0 Or li.Tag.o.type = 1 Then
+            If li.Tag.o.type = ObjectInfo.ObjectType.Root Or li.Tag.o.type = ObjectInfo.ObjectType.Folder Then
                 If Not CanPasteFolder(FindTreeNodeFromListItemTag(li.Tag)) Then
                     Exit Sub
                 End If
@@ -1601,7 +1601,7 @@ Public Class frmHome
         ' listview→listviewの場合は表示・隠すの問題は無いため。
         ' listview→treeviewの場合は、データ先を非表示にしておく必要がある。
         For Each li As ListViewItem In m_ClipBoardItems
-            If li.Tag.o.type = 0 Or li.Tag.o.type = 1 Then
+            If li.Tag.o.type = ObjectInfo.ObjectType.Root Or li.Tag.o.type = ObjectInfo.ObjectType.Folder Then
                 Dim Name As String = GetCopiedName4(li.Text, TreeView1.SelectedNode)
                 Dim t As TreeNode = FindTreeNodeFromListItemTag(li.Tag)
                 Dim tCopy As TreeNode = t.Clone
@@ -1717,7 +1717,7 @@ Public Class frmHome
             If m_Lvs.ContainsKey(ti.lvKey) Then
                 For Each lvi In m_Lvs(ti.lvKey).Items
                     ti = lvi.Tag
-                    If ti.o.Type = 0 Or ti.o.Type = 1 Then
+                    If ti.o.Type = ObjectInfo.ObjectType.Root Or ti.o.Type = ObjectInfo.ObjectType.Folder Then
                         Continue For
                     Else
                         ' Items become child nodes so the tree alone carries the whole menu.
