@@ -824,10 +824,7 @@ Public Class frmHome
         End If
         ' Kept in a field because OdbcNotify reads it when the plugin answers.
         m_ni = lv.SelectedItems(0).Tag
-        Dim t = lv.SelectedItems(0).SubItems(2).Text
-        Dim o = lv.SelectedItems(0).SubItems(1).Text
         Dim n As TreeNode
-        Dim m As String = lv.SelectedItems(0).SubItems(0).Text
 
         'ユーザーの場合、フォルダの場合
         If m_ni.o.Type = ObjectInfo.ObjectType.Root Or m_ni.o.Type = ObjectInfo.ObjectType.Folder Then
@@ -1529,7 +1526,6 @@ Public Class frmHome
 
 
         Dim bIsCut As Boolean = ToolSt_Btn_ItemCut.Checked
-        Dim bIsPaste As Boolean = Not bIsCut
 
         ' Nodes are rebuilt below, so the selection is found again by its full path.
         Dim FullPath As String = TreeView1.SelectedNode.FullPath
@@ -1660,7 +1656,6 @@ Public Class frmHome
     ''' </summary>
     Private Function CanPasteFolder(ByVal Node As TreeNode) As Boolean
         Dim isMove As Boolean = ToolSt_Btn_ItemCut.Checked
-        Dim isCopy As Boolean = Not isMove
 
         '選択した親と、自分が同じ場合は駄目
         If Object.ReferenceEquals(TreeView1.SelectedNode, Node) Then
