@@ -904,7 +904,7 @@ Public Class frmHome
     ''' </summary>
     Private Sub AddHistory(ByVal o As ObjectInfo)
         Dim xnUsr As XElement
-        Dim para As New ArrayList
+        Dim sameDayEntries As New ArrayList
 
         o.Date = DateTime.Now
 
@@ -916,12 +916,12 @@ Public Class frmHome
                 ' The date is 14 digits in yyyyMMddHHmmss, and the first 8 give the day.
                 Dim d As String = xn.Element("date").Value.Substring(0, 8)
                 If d = DateTime.Now.ToString("yyyyMMdd") Then
-                    para.Add(xn)
+                    sameDayEntries.Add(xn)
                 End If
             End If
         Next
         ' Removed after the loop so the Elements enumeration is not changed while it runs.
-        For Each i In para
+        For Each i In sameDayEntries
             i.remove()
         Next
 
@@ -1334,25 +1334,25 @@ Public Class frmHome
 
                     '削除するか選択する。
                     '選択リストから確認を行う
-                    Dim iType0 As Integer = 0   'ユーザー
-                    Dim iType1 As Integer = 0   'フォルダ
+                    Dim folderCount As Integer = 0   'ユーザー・フォルダ
+                    Dim objectCount As Integer = 0   'それ以外
                     For Each li As ListViewItem In lv.SelectedItems
                         If (li.Tag.o.Type = ObjectInfo.ObjectType.Root Or li.Tag.o.type = ObjectInfo.ObjectType.Folder) Then
-                            iType0 = iType0 + 1
+                            folderCount = folderCount + 1
                         Else
-                            iType1 = iType1 + 1
+                            objectCount = objectCount + 1
                         End If
                     Next
                     Dim msgr As Microsoft.VisualBasic.MsgBoxResult
-                    ' iType0 counts users and folders, iType1 the other items. The prompt follows
+                    ' folderCount counts users and folders, objectCount the other items. The prompt follows
                     ' the mix, and an empty selection does nothing.
-                    If iType0 > 0 And iType1 > 0 Then
+                    If folderCount > 0 And objectCount > 0 Then
                         msgr = AskMsg(My.Resources.AskDeleteBoth)
-                    ElseIf iType0 > 0 And iType1 = 0 Then
+                    ElseIf folderCount > 0 And objectCount = 0 Then
                         msgr = AskMsg(My.Resources.AskFolderDelete)
-                    ElseIf iType0 = 0 And iType1 > 0 Then
+                    ElseIf folderCount = 0 And objectCount > 0 Then
                         msgr = AskMsg(My.Resources.AskListItemDelete)
-                    ElseIf iType0 = 0 And iType1 = 0 Then
+                    ElseIf folderCount = 0 And objectCount = 0 Then
                         Me.Cursor = Cursors.Default
                         Exit Sub
                     Else
@@ -1403,7 +1403,7 @@ Public Class frmHome
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub DeleteByListView(ByVal li As ListViewItem, ByVal isSaerching As Boolean)
+    Private Sub DeleteByListView(ByVal li As ListViewItem, ByVal isSearching As Boolean)
         Select Case li.Tag.o.type
             Case ObjectInfo.ObjectType.Root  'ユーザー
                 ErrMsg(My.Resources.RootNotDelete)
@@ -1413,7 +1413,7 @@ Public Class frmHome
                 DeleteByTreeView(FindTreeNodeFromListItemTag(li.Tag))
                 li.Remove()
             Case ObjectInfo.ObjectType.Table, ObjectInfo.ObjectType.View, ObjectInfo.ObjectType.Synonym, ObjectInfo.ObjectType.Script
-                If isSaerching Then
+                If isSearching Then
                     ' In the search list, Tag is the source list, so the source item is removed
                     ' as well.
                     FindSourceItem(li).Remove()
