@@ -39,7 +39,7 @@ Public Class OptionForm
     ''' Wired in Load to every btn_ colour button. The matching swatch is found by name:
     ''' "btn_doc_fontcolor" becomes "lbl" + "_doc_fontcolor".
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ColorButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         Dim senderName As String = sender.name
 
@@ -115,7 +115,7 @@ Public Class OptionForm
             groupbox1.Controls("lbl_" & gb).BackColor = _
             GetColorFromIni(itm(0), itm(1))
 
-            AddHandler groupbox1.Controls("btn_" & gb).Click, AddressOf Me.Button1_Click
+            AddHandler groupbox1.Controls("btn_" & gb).Click, AddressOf Me.ColorButton_Click
 
             ic(a) = _
             System.Drawing.ColorTranslator.ToWin32(groupbox1.Controls("lbl_" & gb).BackColor)
@@ -150,7 +150,7 @@ Public Class OptionForm
 
     End Sub
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
         With FontDialog1
 
