@@ -109,16 +109,16 @@ Public Class OptionForm
         a = 0
 
         For Each itm As String() In m_colitems
-            Dim gb As String
-            gb = itm(0) & "_" & itm(1)
+            Dim sectionKey As String
+            sectionKey = itm(0) & "_" & itm(1)
 
-            groupbox1.Controls("lbl_" & gb).BackColor = _
+            groupbox1.Controls("lbl_" & sectionKey).BackColor = _
             GetColorFromIni(itm(0), itm(1))
 
-            AddHandler groupbox1.Controls("btn_" & gb).Click, AddressOf Me.ColorButton_Click
+            AddHandler groupbox1.Controls("btn_" & sectionKey).Click, AddressOf Me.ColorButton_Click
 
             ic(a) = _
-            System.Drawing.ColorTranslator.ToWin32(groupbox1.Controls("lbl_" & gb).BackColor)
+            System.Drawing.ColorTranslator.ToWin32(groupbox1.Controls("lbl_" & sectionKey).BackColor)
 
             a = a + 1
         Next
