@@ -425,19 +425,18 @@ Public Class ExcelCOM
 
         ' Requires exactly one general-info row. Its COUNT value is used as a row-count estimate.
         If dtTable IsNot Nothing AndAlso dtTable.Rows.Count = 1 AndAlso dtDesc IsNot Nothing AndAlso dtDesc.Rows.Count > 0 Then
-            ' Col holds the row-count estimate and Row holds the column count.
-            Dim Col As Integer = CInt(dtTable.Rows(0).Item("COUNT").ToString)
-            Dim Row As Integer = dtDesc.Rows.Count
+            Dim rowEstimate As Integer = CInt(dtTable.Rows(0).Item("COUNT").ToString)
+            Dim columnCount As Integer = dtDesc.Rows.Count
             If m_ExcelVer <= 11 Then
                 '2003 以前
                 ' 列の制約事項(256列)
-                If Col >= 65536 OrElse Row >= 256 Then
+                If rowEstimate >= 65536 OrElse columnCount >= 256 Then
                     Return "行または列が多すぎます"
                 End If
             ElseIf m_ExcelVer >= 12 Then
                 '2007 以降
                 ' 列の制約事項(16384列)
-                If Col >= 1048576 OrElse Row >= 16384 Then
+                If rowEstimate >= 1048576 OrElse columnCount >= 16384 Then
                     Return "行または列が多すぎます"
                 End If
             End If
