@@ -502,16 +502,16 @@ Public Class ExcelCOM
 
                     xlInWorkSheets = xlInSBook.Worksheets
 
-                    xlWorkSheet = xlInWorkSheets.Item(1)
+                    xlInWorkSheet = xlInWorkSheets.Item(1)
 
                     Dim Cnt As Integer = xlWorkSheets.Count
 
-                    xlInWorkSheet = xlWorkSheets.Item(Cnt)
+                    xlWorkSheet = xlWorkSheets.Item(Cnt)
 
 
                     ' Copies the first sheet of the exported book after the last sheet of the book
                     ' based on the output file.
-                    xlWorkSheet.Copy(After:=xlInWorkSheet)
+                    xlInWorkSheet.Copy(After:=xlWorkSheet)
 
                     xlApp.DisplayAlerts = False
 
