@@ -413,14 +413,14 @@ Public Class ExcelCOM
 
         'データソース取得
         '1.オブジェクト指定
-        Dim e1 As FileFlags
+        Dim saveFlags As FileFlags
         ' Version 12 or later saves as OpenXml; anything else uses the default format.
         If m_ExcelVer >= 12 Then
             '2007 以降
-            e1 = FileFlags.OpenXml
+            saveFlags = FileFlags.OpenXml
         Else
             '2003 以前
-            e1 = FileFlags.None
+            saveFlags = FileFlags.None
         End If
 
         ' Requires exactly one general-info row. Its COUNT value is used as a row-count estimate.
@@ -455,7 +455,7 @@ Public Class ExcelCOM
 
             '1st out
             Dim tmpFileName As String = Path.GetTempFileName
-            c1fg.SaveExcel(tmpFileName, e1)
+            c1fg.SaveExcel(tmpFileName, saveFlags)
 
             ' A table whose headers could not be added is not written.
             If Not AddHeader(tmpFileName, dtDesc, objinf) Then
