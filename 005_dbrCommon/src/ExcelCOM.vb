@@ -361,7 +361,7 @@ Public Class ExcelCOM
         pv.Add(m_LogonUser)
         pv.Add(m_LogonPass)
         pv.Add(m_ConfigPass)
-        pv.Add(objinf.Type - 2)
+        pv.Add(objinf.Type - ObjectInfo.ObjectType.Table)
         pv.Add(objinf.Object)
         pv.Add(nType)
         pv.Add(0)
