@@ -574,7 +574,7 @@ Public Class ExcelCOM
 
         'エクセル展開ブック作成
         Dim xlApp, xlBooks, xlBook, xlWorkSheets, xlSheet, xlWorkSheet, xlRange, xlRow, xlRegion, xlBorders, xlBorder, xlCols As Object
-        Dim ire As Object
+        Dim xlCell As Object
         xlApp = Nothing
         xlBooks = Nothing
         xlBook = Nothing
@@ -582,7 +582,7 @@ Public Class ExcelCOM
         xlSheet = Nothing
         xlWorkSheet = Nothing
         xlRange = Nothing
-        ire = Nothing
+        xlCell = Nothing
         xlRow = Nothing
         xlRegion = Nothing
         xlBorders = Nothing
@@ -618,35 +618,35 @@ Public Class ExcelCOM
 
             ' Excel内部で文字コード変換が実行される事を防ぐ
             xlRange = xlWorkSheet.Cells
-            ire = xlRange(1, 1)
-            xlRow = ire.EntireRow
+            xlCell = xlRange(1, 1)
+            xlRow = xlCell.EntireRow
 
             ' Shifts the data down one row so that row 1 can hold the headers.
             xlRow.Insert()
 
             RCO(xlRow)
-            RCO(ire)
+            RCO(xlCell)
 
             '23.02.13 項目名を先頭行に追加する 
             For i As Integer = 0 To Cols.Rows.Count - 1 Step 1
-                ire = xlRange(1, i + 1)
-                With ire
+                xlCell = xlRange(1, i + 1)
+                With xlCell
                     ' Column i + 1 gets the comment of the i-th column definition, so the order of
                     ' the definitions must match the order of the grid's columns.
                     .Value = Cols.Rows.Item(i).Item("COMMENTS").ToString
                 End With
-                RCO(ire)
+                RCO(xlCell)
             Next
             RCO(xlRange)
 
             '   罫線設定を行う 
             xlRange = xlWorkSheet.Cells
-            ire = xlRange(1, 1)
+            xlCell = xlRange(1, 1)
             ' CurrentRegion is the block around A1 that is bounded by empty rows and columns, so a
             ' fully empty column stops the borders.
-            xlRegion = ire.CurrentRegion
+            xlRegion = xlCell.CurrentRegion
             xlRegion.Select()
-            RCO(ire)
+            RCO(xlCell)
             xlBorders = xlRegion.Borders
             'Excel罫線
             For i As Integer = 7 To 12 Step 1 ' 2010,2012,Mac時対策
@@ -665,9 +665,9 @@ Public Class ExcelCOM
             xlCols = xlRegion.Columns
             xlCols.AutoFit()
             RCO(xlCols)
-            ire = xlRange(1, 1)
-            ire.Select()
-            RCO(ire)
+            xlCell = xlRange(1, 1)
+            xlCell.Select()
+            RCO(xlCell)
 
             ' Overwrites fn with the same path and format.
             xlBook.SaveAs(fn, CInt(xlBook.FileFormat))
@@ -683,7 +683,7 @@ Public Class ExcelCOM
                 xlApp.Quit()
             End If
             RCO(xlRow)
-            RCO(ire)
+            RCO(xlCell)
             RCO(xlRange)
             RCO(xlCols)
             RCO(xlBorders)
