@@ -217,11 +217,11 @@ Public Class ExcelCOM
 
             '-------------------------------
             '   Index section
-            Dim s As Integer = dtDesc.Rows.Count + 9
-            Dim p As String = ""
-            Dim pp As String = ""
-            Dim cs As String = ""
-            Dim ct As String = ""
+            Dim indexRow As Integer = dtDesc.Rows.Count + 9
+            Dim indexName As String = ""
+            Dim indexColumns As String = ""
+            Dim separator As String = ""
+            Dim constraintType As String = ""
 
             For i As Integer = 0 To dtDescInd.Rows.Count - 1 Step 1
                 System.Windows.Forms.Application.DoEvents()
@@ -229,71 +229,71 @@ Public Class ExcelCOM
                 ' Rows of one index must be adjacent; a change of INDEX_NAME writes out the group
                 ' collected so far. If the same name shows up again later, it is written as a
                 ' second entry.
-                If p <> row.Item("INDEX_NAME").ToString AndAlso p <> "" Then
+                If indexName <> row.Item("INDEX_NAME").ToString AndAlso indexName <> "" Then
                     '2.項目
-                    xlCell = RangeData(s, 2)
+                    xlCell = RangeData(indexRow, 2)
                     With xlCell
-                        .Value = p
+                        .Value = indexName
                     End With
                     RCO(xlCell)
                     '9.備考
-                    xlCell = RangeData(s, 9)
+                    xlCell = RangeData(indexRow, 9)
                     With xlCell
-                        .Value = pp
+                        .Value = indexColumns
                     End With
                     RCO(xlCell)
                     '3.型
-                    xlCell = RangeData(s, 3)
+                    xlCell = RangeData(indexRow, 3)
                     With xlCell
                         .Value = "索引"
                     End With
                     RCO(xlCell)
-                    ' ct holds the CONSTRAINT_TYPE of the group's last row. "P" overwrites 索引 with
+                    ' constraintType holds the CONSTRAINT_TYPE of the group's last row. "P" overwrites 索引 with
                     ' 主キー in the same cell and moves one extra row down.
-                    If ct = "P" Then
-                        xlCell = RangeData(s, 3)
+                    If constraintType = "P" Then
+                        xlCell = RangeData(indexRow, 3)
                         With xlCell
                             .Value = "主キー"
                         End With
                         RCO(xlCell)
-                        s += 1
+                        indexRow += 1
                     End If
-                    pp = ""
-                    cs = ""
-                    s += 1
+                    indexColumns = ""
+                    separator = ""
+                    indexRow += 1
                 End If
 
                 ' Builds the comma-separated column list, e.g. "ID, CODE".
-                pp = pp & cs & row.Item("COLUMN_NAME").ToString
-                cs = ", "
-                p = row.Item("INDEX_NAME").ToString
-                ct = row.Item("CONSTRAINT_TYPE").ToString
+                indexColumns = indexColumns & separator & row.Item("COLUMN_NAME").ToString
+                separator = ", "
+                indexName = row.Item("INDEX_NAME").ToString
+                constraintType = row.Item("CONSTRAINT_TYPE").ToString
 
             Next
 
-            ' Writes the last group, which the loop never reaches. When there are no index rows, p
+            ' Writes the last group, which the loop never reaches. When there are no index rows, indexName
             ' stays "" and nothing is written.
-            If p <> "" Then
+            If indexName <> "" Then
                 '2.項目
-                xlCell = RangeData(s, 2)
+                xlCell = RangeData(indexRow, 2)
                 With xlCell
-                    .Value = p
+                    .Value = indexName
                 End With
                 RCO(xlCell)
                 '9.備考
-                xlCell = RangeData(s, 9)
+                xlCell = RangeData(indexRow, 9)
                 With xlCell
-                    .Value = pp
+                    .Value = indexColumns
                 End With
                 RCO(xlCell)
                 '3.型
-                xlCell = RangeData(s, 3)
+                xlCell = RangeData(indexRow, 3)
                 With xlCell
                     .Value = "索引"
                 End With
                 RCO(xlCell)
-                If ct = "P" Then
-                    xlCell = RangeData(s, 3)
+                If constraintType = "P" Then
+                    xlCell = RangeData(indexRow, 3)
                     With xlCell
                         .Value = "主キー"
                     End With
