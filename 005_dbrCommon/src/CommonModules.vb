@@ -938,13 +938,13 @@ Public Module CommonModules
         For Each o In V.Items
             If TypeOf o Is ToolStripButton Then
                 dl = DirectCast(o, ToolStripButton)
-                If dl.Text.IndexOf("アイコン") >= 0 AndAlso x = 0 Then
+                If dl.Text.IndexOf("アイコン") >= 0 AndAlso x = View.LargeIcon Then
                     dl.Checked = True
                 End If
-                If dl.Text.IndexOf("一覧") >= 0 AndAlso x = 3 Then
+                If dl.Text.IndexOf("一覧") >= 0 AndAlso x = View.List Then
                     dl.Checked = True
                 End If
-                If dl.Text.IndexOf("詳細") >= 0 AndAlso x = 1 Then
+                If dl.Text.IndexOf("詳細") >= 0 AndAlso x = View.Details Then
                     dl.Checked = True
                 End If
             End If
@@ -977,13 +977,13 @@ Public Module CommonModules
                     With DirectCast(o, ToolStripButton)
                         If .Checked Then
                             If .Text.IndexOf("アイコン") >= 0 Then
-                                x = 0
+                                x = View.LargeIcon
                             End If
                             If .Text.IndexOf("一覧") >= 0 Then
-                                x = 3
+                                x = View.List
                             End If
                             If .Text.IndexOf("詳細") >= 0 Then
-                                x = 1
+                                x = View.Details
                             End If
                         End If
                     End With
