@@ -582,11 +582,11 @@ Public Module CommonModules
     ''' Returns the first button whose Tag holds hwnd, or Nothing.
     ''' </summary>
     Private Function FindButton(ByVal hwnd As IntPtr) As ToolStripButton
-        Dim dl As Object
-        For Each dl In ToolWindow.Items
-            If TypeOf dl Is ToolStripButton Then
-                If CType(DirectCast(dl, ToolStripButton).Tag, System.IntPtr) = hwnd Then
-                    Return DirectCast(dl, ToolStripButton)
+        Dim item As Object
+        For Each item In ToolWindow.Items
+            If TypeOf item Is ToolStripButton Then
+                If CType(DirectCast(item, ToolStripButton).Tag, System.IntPtr) = hwnd Then
+                    Return DirectCast(item, ToolStripButton)
                 End If
             End If
         Next
@@ -934,18 +934,18 @@ Public Module CommonModules
         End Try
 
         Dim o As Object
-        Dim dl As ToolStripButton
+        Dim button As ToolStripButton
         For Each o In V.Items
             If TypeOf o Is ToolStripButton Then
-                dl = DirectCast(o, ToolStripButton)
-                If dl.Text.IndexOf("アイコン") >= 0 AndAlso x = View.LargeIcon Then
-                    dl.Checked = True
+                button = DirectCast(o, ToolStripButton)
+                If button.Text.IndexOf("アイコン") >= 0 AndAlso x = View.LargeIcon Then
+                    button.Checked = True
                 End If
-                If dl.Text.IndexOf("一覧") >= 0 AndAlso x = View.List Then
-                    dl.Checked = True
+                If button.Text.IndexOf("一覧") >= 0 AndAlso x = View.List Then
+                    button.Checked = True
                 End If
-                If dl.Text.IndexOf("詳細") >= 0 AndAlso x = View.Details Then
-                    dl.Checked = True
+                If button.Text.IndexOf("詳細") >= 0 AndAlso x = View.Details Then
+                    button.Checked = True
                 End If
             End If
         Next
