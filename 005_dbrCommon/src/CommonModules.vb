@@ -472,7 +472,7 @@ Public Module CommonModules
                 ' dispose of the button when the window closes.
                 AddHandler childForm.FormClosing, AddressOf tsclose
                 AddHandler childForm.Activated, AddressOf tsActivate
-                AddHandler childForm.Deactivate, AddressOf tsDeactivte
+                AddHandler childForm.Deactivate, AddressOf tsDeactivate
 
                 ' Nothing as event args skips the close checks, so this only checks the new button
                 ' and activates its window.
@@ -548,7 +548,7 @@ Public Module CommonModules
         End If
     End Sub
 
-    Private Sub tsDeactivte(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tsDeactivate(ByVal sender As Object, ByVal e As EventArgs)
         Dim frm As Form = DirectCast(sender, Form)
         Dim tsButton = FindButton(frm.Handle)
         If tsButton IsNot Nothing Then
