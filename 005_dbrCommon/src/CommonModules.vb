@@ -461,11 +461,9 @@ Public Module CommonModules
                 tsButton.ImageIndex = h.Type
 
                 'タイトル文字列は適当に調整
-                Dim s As String
                 ' 16 of the 150 pixels are kept out of the text, leaving 134 for the title; the
                 ' full title stays in the tooltip.
-                s = ChopString(childForm.Text, tsButton.Width - 16)
-                tsButton.Text = s
+                tsButton.Text = ChopString(childForm.Text, tsButton.Width - 16)
                 tsButton.ToolTipText = childForm.Text
 
                 ' These handlers keep the button's checked state in step with the window and
@@ -697,10 +695,9 @@ Public Module CommonModules
     ''' </summary>
     Sub ErrMsg(ByVal msg As String, ParamArray params() As Object)
         Dim s As New StringBuilder
-        Dim res As MsgBoxResult
         s.Clear()
         s.AppendFormat(msg, params)
-        res = MsgBox(s.ToString, MsgBoxStyle.Critical, "DBReflector")
+        MsgBox(s.ToString, MsgBoxStyle.Critical, "DBReflector")
     End Sub
 
     ''' <summary>
@@ -708,19 +705,16 @@ Public Module CommonModules
     ''' </summary>
     Function AskMsg(ByVal msg As String, ParamArray params() As Object) As MsgBoxResult
         Dim s As New StringBuilder
-        Dim res As MsgBoxResult
         s.Clear()
         s.AppendFormat(msg, params)
-        res = MsgBox(s.ToString, CType(MsgBoxStyle.Question + MsgBoxStyle.YesNo, MsgBoxStyle), "DBReflector")
-        Return res
+        Return MsgBox(s.ToString, CType(MsgBoxStyle.Question + MsgBoxStyle.YesNo, MsgBoxStyle), "DBReflector")
     End Function
 
     Public Sub InfMsg(ByVal msg As String, ParamArray params() As Object)
         Dim s As New StringBuilder
-        Dim res As MsgBoxResult
         s.Clear()
         s.AppendFormat(msg, params)
-        res = MsgBox(s.ToString, MsgBoxStyle.Information, "DBReflector")
+        MsgBox(s.ToString, MsgBoxStyle.Information, "DBReflector")
     End Sub
 #End Region
 
@@ -828,7 +822,7 @@ Public Module CommonModules
         For r = 0 To bmp.Width - 1
             For c = 0 To bmp.Height - 1
                 col = bmp.GetPixel(r, c)
-                a = CInt(col.A)
+                a = col.A
                 nR = CInt((col.R * (100 - ratio) + Backcolor.R * ratio) / 100)
                 nG = CInt((col.G * (100 - ratio) + Backcolor.G * ratio) / 100)
                 nB = CInt((col.B * (100 - ratio) + Backcolor.B * ratio) / 100)
@@ -860,8 +854,7 @@ Public Module CommonModules
                 ' malformed entry places the strip at (0,0); a strip without one keeps its row.
                 Dim key As String = WindowName & "_" & ts.Name
                 If ts.Name.StartsWith("tsf_") AndAlso UserFile?.Element("user")?.Element("window")?.Element(key) IsNot Nothing Then
-                    Dim pt As Point = GetLocationFromUsr(UserFile, key)
-                    ts.Location = pt
+                    ts.Location = GetLocationFromUsr(UserFile, key)
                 End If
             Next
         Next
