@@ -122,11 +122,9 @@ Public Class ListViewItemComparer
     ''' </summary>
     Private Function PadLeftCompare(ByVal s1 As String, ByVal s2 As String) As Integer
         ' 右寄せの項目 2つの文字列のPadLeftを行った CompareToの戻り値を返す
-        Dim tmp1 As Integer = s1.Length
-        Dim tmp2 As Integer = s2.Length
-        Dim max As Integer = tmp1
-        If max < tmp2 Then
-            max = tmp2
+        Dim max As Integer = s1.Length
+        If max < s2.Length Then
+            max = s2.Length
         End If
         Return String.Compare(s1.PadLeft(max), s2.PadLeft(max))
     End Function
